@@ -1,0 +1,224 @@
+Partial Class frmEditMeet
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Friend WithEvents btnClose As System.Windows.Forms.Button
+    Friend WithEvents txtAddInfo As System.Windows.Forms.TextBox
+    Friend WithEvents lblAddInfo As System.Windows.Forms.Label
+    Friend WithEvents txtPerson As System.Windows.Forms.TextBox
+    Friend WithEvents lblPerson As System.Windows.Forms.Label
+    Friend WithEvents txtResult As System.Windows.Forms.TextBox
+    Friend WithEvents lblResult As System.Windows.Forms.Label
+    Friend WithEvents lblConcurents As System.Windows.Forms.Label
+    Friend WithEvents txtConcurents As System.Windows.Forms.TextBox
+    Friend WithEvents lblSkidki As System.Windows.Forms.Label
+    Friend WithEvents txtSkidki As System.Windows.Forms.TextBox
+    Friend WithEvents lblDateMeet As System.Windows.Forms.Label
+    Friend WithEvents txtDateMeet As System.Windows.Forms.TextBox
+    Friend WithEvents btnUpdate As System.Windows.Forms.Button
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmEditMeet))
+        Me.btnClose = New System.Windows.Forms.Button
+        Me.txtDateMeet = New System.Windows.Forms.TextBox
+        Me.txtPerson = New System.Windows.Forms.TextBox
+        Me.txtResult = New System.Windows.Forms.TextBox
+        Me.txtAddInfo = New System.Windows.Forms.TextBox
+        Me.lblDateMeet = New System.Windows.Forms.Label
+        Me.lblPerson = New System.Windows.Forms.Label
+        Me.lblResult = New System.Windows.Forms.Label
+        Me.lblAddInfo = New System.Windows.Forms.Label
+        Me.btnUpdate = New System.Windows.Forms.Button
+        Me.lblConcurents = New System.Windows.Forms.Label
+        Me.txtConcurents = New System.Windows.Forms.TextBox
+        Me.lblSkidki = New System.Windows.Forms.Label
+        Me.txtSkidki = New System.Windows.Forms.TextBox
+        Me.SuspendLayout()
+        '
+        'btnClose
+        '
+        Me.btnClose.BackColor = System.Drawing.SystemColors.ActiveBorder
+        Me.btnClose.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnClose.Location = New System.Drawing.Point(392, 560)
+        Me.btnClose.Name = "btnClose"
+        Me.btnClose.Size = New System.Drawing.Size(112, 23)
+        Me.btnClose.TabIndex = 0
+        Me.btnClose.Text = "Закрыть"
+        '
+        'txtDateMeet
+        '
+        Me.txtDateMeet.AccessibleDescription = "txtName"
+        Me.txtDateMeet.AccessibleName = "txtName"
+        Me.txtDateMeet.Location = New System.Drawing.Point(152, 16)
+        Me.txtDateMeet.MaxLength = 100
+        Me.txtDateMeet.Name = "txtDateMeet"
+        Me.txtDateMeet.Size = New System.Drawing.Size(352, 20)
+        Me.txtDateMeet.TabIndex = 1
+        Me.txtDateMeet.Text = ""
+        '
+        'txtPerson
+        '
+        Me.txtPerson.AccessibleDescription = "txtTelephone"
+        Me.txtPerson.AccessibleName = "txtTelephone"
+        Me.txtPerson.Location = New System.Drawing.Point(152, 56)
+        Me.txtPerson.MaxLength = 200
+        Me.txtPerson.Name = "txtPerson"
+        Me.txtPerson.Size = New System.Drawing.Size(352, 20)
+        Me.txtPerson.TabIndex = 2
+        Me.txtPerson.Text = ""
+        '
+        'txtResult
+        '
+        Me.txtResult.AccessibleDescription = "txtEmail"
+        Me.txtResult.AccessibleName = "txtEmail"
+        Me.txtResult.Location = New System.Drawing.Point(152, 336)
+        Me.txtResult.MaxLength = 200
+        Me.txtResult.Multiline = True
+        Me.txtResult.Name = "txtResult"
+        Me.txtResult.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtResult.Size = New System.Drawing.Size(352, 104)
+        Me.txtResult.TabIndex = 3
+        Me.txtResult.Text = ""
+        '
+        'txtAddInfo
+        '
+        Me.txtAddInfo.AccessibleDescription = "txtAddInfo"
+        Me.txtAddInfo.AccessibleName = "txtAddInfo"
+        Me.txtAddInfo.Location = New System.Drawing.Point(152, 456)
+        Me.txtAddInfo.MaxLength = 200
+        Me.txtAddInfo.Multiline = True
+        Me.txtAddInfo.Name = "txtAddInfo"
+        Me.txtAddInfo.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtAddInfo.Size = New System.Drawing.Size(352, 96)
+        Me.txtAddInfo.TabIndex = 4
+        Me.txtAddInfo.Text = ""
+        '
+        'lblDateMeet
+        '
+        Me.lblDateMeet.Location = New System.Drawing.Point(8, 16)
+        Me.lblDateMeet.Name = "lblDateMeet"
+        Me.lblDateMeet.Size = New System.Drawing.Size(144, 16)
+        Me.lblDateMeet.TabIndex = 5
+        Me.lblDateMeet.Text = "Дата встречи"
+        '
+        'lblPerson
+        '
+        Me.lblPerson.Location = New System.Drawing.Point(8, 56)
+        Me.lblPerson.Name = "lblPerson"
+        Me.lblPerson.Size = New System.Drawing.Size(144, 23)
+        Me.lblPerson.TabIndex = 6
+        Me.lblPerson.Text = "Контактное лицо клиента"
+        '
+        'lblResult
+        '
+        Me.lblResult.Location = New System.Drawing.Point(8, 336)
+        Me.lblResult.Name = "lblResult"
+        Me.lblResult.Size = New System.Drawing.Size(112, 23)
+        Me.lblResult.TabIndex = 7
+        Me.lblResult.Text = "Итоги встречи"
+        '
+        'lblAddInfo
+        '
+        Me.lblAddInfo.Location = New System.Drawing.Point(8, 456)
+        Me.lblAddInfo.Name = "lblAddInfo"
+        Me.lblAddInfo.TabIndex = 8
+        Me.lblAddInfo.Text = "Доп. информация"
+        '
+        'btnUpdate
+        '
+        Me.btnUpdate.AccessibleDescription = "btnAdd"
+        Me.btnUpdate.AccessibleName = "btnAdd"
+        Me.btnUpdate.BackColor = System.Drawing.SystemColors.ActiveBorder
+        Me.btnUpdate.Location = New System.Drawing.Point(272, 560)
+        Me.btnUpdate.Name = "btnUpdate"
+        Me.btnUpdate.Size = New System.Drawing.Size(112, 23)
+        Me.btnUpdate.TabIndex = 9
+        Me.btnUpdate.Text = "Обновить"
+        '
+        'lblConcurents
+        '
+        Me.lblConcurents.Location = New System.Drawing.Point(8, 96)
+        Me.lblConcurents.Name = "lblConcurents"
+        Me.lblConcurents.Size = New System.Drawing.Size(112, 23)
+        Me.lblConcurents.TabIndex = 12
+        Me.lblConcurents.Text = "Конкуренты"
+        '
+        'txtConcurents
+        '
+        Me.txtConcurents.AccessibleDescription = "txtEmail"
+        Me.txtConcurents.AccessibleName = "txtEmail"
+        Me.txtConcurents.Location = New System.Drawing.Point(152, 96)
+        Me.txtConcurents.MaxLength = 200
+        Me.txtConcurents.Multiline = True
+        Me.txtConcurents.Name = "txtConcurents"
+        Me.txtConcurents.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtConcurents.Size = New System.Drawing.Size(352, 104)
+        Me.txtConcurents.TabIndex = 11
+        Me.txtConcurents.Text = ""
+        '
+        'lblSkidki
+        '
+        Me.lblSkidki.Location = New System.Drawing.Point(8, 216)
+        Me.lblSkidki.Name = "lblSkidki"
+        Me.lblSkidki.Size = New System.Drawing.Size(112, 23)
+        Me.lblSkidki.TabIndex = 14
+        Me.lblSkidki.Text = "Скидки"
+        '
+        'txtSkidki
+        '
+        Me.txtSkidki.AccessibleDescription = "txtEmail"
+        Me.txtSkidki.AccessibleName = "txtEmail"
+        Me.txtSkidki.Location = New System.Drawing.Point(152, 216)
+        Me.txtSkidki.MaxLength = 200
+        Me.txtSkidki.Multiline = True
+        Me.txtSkidki.Name = "txtSkidki"
+        Me.txtSkidki.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtSkidki.Size = New System.Drawing.Size(352, 104)
+        Me.txtSkidki.TabIndex = 13
+        Me.txtSkidki.Text = ""
+        '
+        'frmEditMeet
+        '
+        Me.AccessibleDescription = "frmAddPerson"
+        Me.AccessibleName = "frmAddPerson"
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.BackColor = System.Drawing.Color.PowderBlue
+        Me.CancelButton = Me.btnClose
+        Me.ClientSize = New System.Drawing.Size(512, 598)
+        Me.Controls.Add(Me.lblSkidki)
+        Me.Controls.Add(Me.txtSkidki)
+        Me.Controls.Add(Me.txtConcurents)
+        Me.Controls.Add(Me.txtAddInfo)
+        Me.Controls.Add(Me.txtResult)
+        Me.Controls.Add(Me.txtPerson)
+        Me.Controls.Add(Me.txtDateMeet)
+        Me.Controls.Add(Me.lblConcurents)
+        Me.Controls.Add(Me.btnUpdate)
+        Me.Controls.Add(Me.lblAddInfo)
+        Me.Controls.Add(Me.lblResult)
+        Me.Controls.Add(Me.lblPerson)
+        Me.Controls.Add(Me.lblDateMeet)
+        Me.Controls.Add(Me.btnClose)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmEditMeet"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Встречи с клиентом"
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
