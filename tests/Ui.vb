@@ -1,0 +1,199 @@
+Imports System.IO
+Imports System.Runtime.ExceptionServices
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Drives the program's forms as a user does. Each test runs on its own STA thread, against an
+''' empty data folder. A System.Windows.Forms.Timer, ticking inside the modal loops that the program
+''' enters, answers its message boxes and fills its modal dialogs in the order the test expects them.
+''' </summary>
+Public Class Ui
+
+    Public Const Password As String = "<ADMIN_PASSWORD>"
+
+    ''' <summary>The text of every message box answered, in order.</summary>
+    Public ReadOnly Messages As New List(Of String)
+
+    Private Class Expectation
+        Public Expected As String
+        Public Matches As Func(Of Form, Boolean)
+        Public Act As Action(Of Form)
+    End Class
+
+    Private ReadOnly Expectations As New Queue(Of Expectation)
+    Private ReadOnly Handled As New HashSet(Of Form)
+    Private WithEvents Ticker As New System.Windows.Forms.Timer With {.Interval = 30}
+    Private Failure As Exception
+    Private IdleTicks As Integer
+
+    ''' <summary>Runs a test body on a new STA thread after the program's db folders are removed.</summary>
+    Public Shared Sub Run(body As Action(Of Ui))
+        Dim err As ExceptionDispatchInfo = Nothing
+        For Each folder In Directory.GetDirectories(Application.StartupPath, "db*")
+            Directory.Delete(folder, True)
+        Next
+        Dim worker As New Thread(
+            Sub()
+                Dim ui As New Ui
+                Try
+                    ui.Ticker.Start()
+                    body(ui)
+                    ui.Check()
+                Catch ex As Exception
+                    err = ExceptionDispatchInfo.Capture(If(ui.Failure, ex))
+                Finally
+                    ui.Ticker.Stop()
+                    For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                        f.Dispose()
+                    Next
+                End Try
+            End Sub)
+        worker.SetApartmentState(ApartmentState.STA)
+        worker.Start()
+        If Not worker.Join(120000) Then Throw New TimeoutException("the forms did not finish")
+        If err IsNot Nothing Then err.Throw()
+    End Sub
+
+    ''' <summary>Expects a message box whose text contains part, and answers it with reply.</summary>
+    Public Sub Answer(part As String, Optional reply As DialogResult = DialogResult.OK)
+        Expectations.Enqueue(New Expectation With {
+            .Expected = "a message with «" & part & "»",
+            .Matches = Function(f) If(MessageText(f), "").Contains(part),
+            .Act = Sub(f) f.DialogResult = reply})
+    End Sub
+
+    ''' <summary>Expects the modal dialog T and fills it as the user would.</summary>
+    Public Sub Fill(Of T As Form)(fillIn As Action(Of T))
+        Expectations.Enqueue(New Expectation With {
+            .Expected = "the dialog " & GetType(T).Name,
+            .Matches = Function(f) TypeOf f Is T,
+            .Act = Sub(f) fillIn(DirectCast(f, T))})
+    End Sub
+
+    ''' <summary>Fails when a message or dialog that the test expected was never shown.</summary>
+    Public Sub Check()
+        If Failure IsNot Nothing Then ExceptionDispatchInfo.Capture(Failure).Throw()
+        If Expectations.Count > 0 Then Throw New Exception("never shown: " & Expectations.Peek().Expected)
+    End Sub
+
+    Private Shared Function MessageText(f As Form) As String
+        If f.GetType().Name <> "MessageBoxForm" Then Return Nothing
+        Return CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+    End Function
+
+    Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
+        Dim top = Application.OpenForms.Cast(Of Form).ToList().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+        If top Is Nothing Then Return
+        If Handled.Contains(top) Then
+            ' A dialog that its filler left open would hold the test forever.
+            IdleTicks += 1
+            If IdleTicks > 300 Then Fail(top, New Exception(top.Name & " was left open"))
+            Return
+        End If
+        Handled.Add(top)
+        IdleTicks = 0
+        If Expectations.Count = 0 OrElse Not Expectations.Peek().Matches(top) Then
+            Dim what = If(Expectations.Count = 0, "nothing", Expectations.Peek().Expected)
+            Fail(top, New Exception("expected " & what & ", but " & If(MessageText(top), top.Name) & " was shown"))
+            Return
+        End If
+        Dim text = MessageText(top)
+        If text IsNot Nothing Then Messages.Add(text)
+        Dim act = Expectations.Dequeue().Act
+        ' Run outside Tick: Mono does not tick a timer again while its Tick runs, and the act may
+        ' open a modal message box that the next tick has to answer.
+        top.BeginInvoke(New MethodInvoker(
+            Sub()
+                Try
+                    act(top)
+                Catch ex As Exception
+                    Fail(top, ex)
+                End Try
+            End Sub))
+    End Sub
+
+    Private Sub Fail(top As Form, ex As Exception)
+        If Failure Is Nothing Then Failure = ex
+        top.DialogResult = DialogResult.Cancel
+    End Sub
+
+    ' ---- what a user does ----
+
+    Public Shared Function Find(Of T As Control)(owner As Control, name As String) As T
+        Return DirectCast(owner.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Public Shared Sub Type(owner As Control, box As String, text As String)
+        Find(Of TextBox)(owner, box).Text = text
+    End Sub
+
+    Public Shared Sub Click(owner As Control, button As String)
+        Find(Of Button)(owner, button).PerformClick()
+    End Sub
+
+    Public Shared Function Label(owner As Control, name As String) As Label
+        Return Find(Of Label)(owner, name)
+    End Function
+
+    ''' <summary>Clicks a menu item of the form by the captions on its path.</summary>
+    Public Shared Sub MenuClick(owner As Form, ParamArray path As String())
+        Dim items = owner.Menu.MenuItems
+        Dim item As MenuItem = Nothing
+        For Each caption In path
+            item = items.Cast(Of MenuItem).Single(Function(m) m.Text = caption)
+            items = item.MenuItems
+        Next
+        item.PerformClick()
+    End Sub
+
+    ''' <summary>The rows that a DataGrid of the form shows.</summary>
+    Public Shared Function Rows(owner As Control, grid As String) As DataRow()
+        Dim g = Find(Of DataGrid)(owner, grid)
+        Return DirectCast(g.DataSource, DataSet).Tables(g.DataMember).Rows.Cast(Of DataRow).ToArray()
+    End Function
+
+    ''' <summary>Selects the grid row whose first column holds id.</summary>
+    Public Shared Sub SelectRow(owner As Control, grid As String, id As Integer)
+        Dim all = Rows(owner, grid)
+        Find(Of DataGrid)(owner, grid).CurrentRowIndex = Array.FindIndex(all, Function(r) CInt(r(0)) = id)
+    End Sub
+
+    Public Shared Function OpenForm(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().Last()
+    End Function
+
+    ' ---- the program's own ways in ----
+
+    ''' <summary>Logs in from the login window and returns the client list that opens.</summary>
+    Public Function LogIn() As frmClients
+        Dim auth As New frmAuth
+        auth.Show()
+        Type(auth, "txtPass", Password)
+        Click(auth, "Button1")
+        Return OpenForm(Of frmClients)()
+    End Function
+
+    ''' <summary>Logs in with no database and makes one with the menu "База данных" > "Создать".</summary>
+    Public Function LogInToNewDatabase() As frmClients
+        Answer("не может быть установлено")
+        Dim clients = LogIn()
+        Answer("Будет создана новая база данных", DialogResult.Yes)
+        Answer("База данных создана успешно")
+        MenuClick(clients, "База данных", "Создать")
+        Return clients
+    End Function
+
+    ''' <summary>Adds a client through "Добавить" and frmAddClient.</summary>
+    Public Sub AddClient(clients As frmClients, name As String, Optional telephone As String = "")
+        Fill(Of frmAddClient)(
+            Sub(f)
+                Type(f, "txtNameClient", name)
+                Type(f, "txtTelephone", telephone)
+                Click(f, "btnAdd")
+            End Sub)
+        Answer("Клиент добавлен успешно")
+        Click(clients, "btnAdd")
+    End Sub
+End Class
