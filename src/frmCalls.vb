@@ -72,6 +72,8 @@ Public Class frmCalls
                 daCalls.Fill(dsCalls, "Calls")
                 dgrCalls.DataSource = dsCalls
                 dgrCalls.DataMember = "Calls"
+                ' Mono's read-only DataGrid fails on being entered while empty if its list allows new rows.
+                DirectCast(CType(BindingContext(dsCalls, "Calls"), CurrencyManager).List, DataView).AllowNew = False
             Catch ex As Exception
                 MsgBox(ex.ToString())
             End Try
@@ -107,8 +109,12 @@ Public Class frmCalls
                                 " Order by DateCall Desc"
         ' Fill appends to the existing table, so it is cleared first. Clearing keeps the table, so
         ' the grid binding to "Calls" stays valid.
+        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
+        ' it unable to select another row.
+        dgrCalls.DataSource = Nothing
         dsCalls.Clear()
         daCalls.Fill(dsCalls, "Calls")
+        dgrCalls.SetDataBinding(dsCalls, "Calls")
     End Sub
 
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
@@ -217,6 +223,7 @@ Public Class frmCalls
             ' before setting them when the first open failed.
             DbfCommand.Connection = DbfConnection
             ' The table is cleared before Fill. If Fill then fails, the grid is left empty.
+            dgrCalls.DataSource = Nothing
             dsCalls.Clear()
             daCalls.SelectCommand = DbfCommand
             Try

@@ -356,6 +356,8 @@ Public Class frmClients
             daClients.Fill(dsClients, "Clients")
             dgrClients.DataSource = dsClients
             dgrClients.DataMember = "Clients"
+            ' Mono's read-only DataGrid fails on being entered while empty if its list allows new rows.
+            DirectCast(CType(BindingContext(dsClients, "Clients"), CurrencyManager).List, DataView).AllowNew = False
             ' Running Create again would move the open database aside, so the item is turned off
             ' once a database is in use.
             MenuItem3.Enabled = False
@@ -408,6 +410,8 @@ Public Class frmClients
             daClients.Fill(dsClients, "Clients")
             dgrClients.DataSource = dsClients
             dgrClients.DataMember = "Clients"
+            ' Mono's read-only DataGrid fails on being entered while empty if its list allows new rows.
+            DirectCast(CType(BindingContext(dsClients, "Clients"), CurrencyManager).List, DataView).AllowNew = False
             ' A database opened, so Create is switched off to keep it from being moved aside.
             MenuItem3.Enabled = False
         End If
@@ -453,6 +457,7 @@ Public Class frmClients
             End Try
             MyDBF.Connection = OdbcConnection1
             ' Cleared so the results replace the grid rows instead of being appended to them.
+            dgrClients.DataSource = Nothing
             dsClients.Clear()
             daClients.SelectCommand = MyDBF
             Try
@@ -481,6 +486,8 @@ Public Class frmClients
 
             End Try
         End If
+        ' Mono's Application.Exit raises Closing on this form again, so it is handled once.
+        RemoveHandler MyBase.Closing, AddressOf frmCLient_Closing
         Application.Exit()
     End Sub
 
@@ -500,8 +507,12 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "select idclient as 'Номер клиента', nameclient as 'Наименование клиента', telephone as 'Контактный телефон', email as 'Электронная почта', address as 'Адрес', addinfo as 'Дополнительные сведения' from CLIENTS"
         ' Cleared before filling so the reload replaces the rows instead of appending them.
+        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
+        ' it unable to select another row.
+        dgrClients.DataSource = Nothing
         dsClients.Clear()
         daClients.Fill(dsClients, "Clients")
+        dgrClients.SetDataBinding(dsClients, "Clients")
     End Sub
 
     ''' <summary>
@@ -1047,6 +1058,7 @@ Public Class frmClients
                 End Try
             End If
             MyDBF.Connection = OdbcConnection1
+            dgrClients.DataSource = Nothing
             dsClients.Clear()
             daClients.SelectCommand = MyDBF
             Try

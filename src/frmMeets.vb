@@ -67,6 +67,8 @@ Public Class frmMeets
                 daMeets.Fill(dsMeets, "Meets")
                 dgrMeets.DataSource = dsMeets
                 dgrMeets.DataMember = "Meets"
+                ' Mono's read-only DataGrid fails on being entered while empty if its list allows new rows.
+                DirectCast(CType(BindingContext(dsMeets, "Meets"), CurrencyManager).List, DataView).AllowNew = False
             Catch ex As Exception
                 MsgBox(ex.ToString)
             End Try
@@ -96,8 +98,12 @@ Public Class frmMeets
         DbfCommand.CommandText = "select IdMeet as 'Номер встречи', DATEMEET as 'Дата встречи', Person as 'Контактное лицо клиента', Concurents as 'Конкуренты', Skidki as 'Скидки', result as 'Итоги встречи', addinfo as 'Дополнительные сведения' from Meets WHERE IdClient = " & IdClient.ToString & " Order by DateMeet Desc"
         ' The table has no primary key, so Fill would append a second copy of every row unless the
         ' table is emptied first.
+        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
+        ' it unable to select another row.
+        dgrMeets.DataSource = Nothing
         dsMeets.Clear()
         daMeets.Fill(dsMeets, "Meets")
+        dgrMeets.SetDataBinding(dsMeets, "Meets")
     End Sub
 
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
@@ -199,6 +205,7 @@ Public Class frmMeets
                 End Try
             End If
             DbfCommand.Connection = DbfConnection
+            dgrMeets.DataSource = Nothing
             dsMeets.Clear()
             daMeets.SelectCommand = DbfCommand
             Try

@@ -73,6 +73,8 @@ Public Class frmObjects
                 Me.daObjects.Fill(Me.dsObjects, "Objects")
                 Me.dgrObjects.DataSource = Me.dsObjects
                 Me.dgrObjects.DataMember = "Objects"
+                ' Mono's read-only DataGrid fails on being entered while empty if its list allows new rows.
+                DirectCast(CType(BindingContext(Me.dsObjects, "Objects"), CurrencyManager).List, DataView).AllowNew = False
             Catch OdbcException As Exception
                 MsgBox("Невозможно прочитать информацию из базы данных", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Чтение информации из базы данных")
             End Try
@@ -111,8 +113,12 @@ Public Class frmObjects
         DbfCommand.CommandText = "select IdObject as 'Номер объекта', Address as 'Адрес объекта', addinfo as 'Дополнительные сведения' from Objects WHERE IdClient = " & Me.IdClient.ToString
         ' Reuses daObjects, whose SelectCommand is DbfCommand as set in Load. Setting CommandText
         ' drops any address filter from Find, so the full list is shown again.
+        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
+        ' it unable to select another row.
+        Me.dgrObjects.DataSource = Nothing
         Me.dsObjects.Clear()
         Me.daObjects.Fill(Me.dsObjects, "Objects")
+        Me.dgrObjects.SetDataBinding(Me.dsObjects, "Objects")
 
     End Sub
 
@@ -231,6 +237,7 @@ Public Class frmObjects
             DbfCommand.Connection = DbfConnection
             ' Cleared before Fill so the search result replaces the rows instead of being added to
             ' them.
+            Me.dgrObjects.DataSource = Nothing
             Me.dsObjects.Clear()
             Me.daObjects.SelectCommand = DbfCommand
 

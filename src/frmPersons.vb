@@ -78,6 +78,8 @@ Public Class frmPersons
                 daPersons.Fill(dsPersons, "Persons")
                 dgrPersons.DataSource = dsPersons
                 dgrPersons.DataMember = "Persons"
+                ' Mono's read-only DataGrid fails on being entered while empty if its list allows new rows.
+                DirectCast(CType(BindingContext(dsPersons, "Persons"), CurrencyManager).List, DataView).AllowNew = False
             Catch exConnection As Exception
                 MsgBox(exConnection.ToString)
             End Try
@@ -107,11 +109,15 @@ Public Class frmPersons
                                      " WHERE IdClient = " & IdClient.ToString
         ' Clear removes the rows but keeps the "Persons" table, so the grid stays bound to the
         ' same DataMember and shows the new rows.
+        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
+        ' it unable to select another row.
+        dgrPersons.DataSource = Nothing
         dsPersons.Clear()
         ' This works only because Load set DbfCommand as daPersons.SelectCommand, so changing
         ' CommandText above changes what the adapter fills. If this form ever gets its own command
         ' object, it must be assigned to the adapter here.
         daPersons.Fill(dsPersons, "Persons")
+        dgrPersons.SetDataBinding(dsPersons, "Persons")
     End Sub
 
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click

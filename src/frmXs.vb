@@ -87,6 +87,8 @@ Public Class frmXs
                 daXs.Fill(dsXs, "Xs")
                 dgrXs.DataSource = dsXs
                 dgrXs.DataMember = "Xs"
+                ' Mono's read-only DataGrid fails on being entered while empty if its list allows new rows.
+                DirectCast(CType(BindingContext(dsXs, "Xs"), CurrencyManager).List, DataView).AllowNew = False
             Catch ex As Exception
                 MsgBox(ex.ToString)
             End Try
@@ -128,11 +130,15 @@ Public Class frmXs
 
         ' Fill adds rows to the existing "Xs" table, so it is emptied first. The grid stays bound
         ' to this same table and shows the new rows without rebinding.
+        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
+        ' it unable to select another row.
+        dgrXs.DataSource = Nothing
         dsXs.Clear()
 
         ' daXs.SelectCommand is DbfCommand itself, and the edit and delete handlers leave a count
         ' or DELETE in its text, so the select text must be set again before this Fill.
         daXs.Fill(dsXs, "Xs")
+        dgrXs.SetDataBinding(dsXs, "Xs")
 
     End Sub
 
