@@ -129,7 +129,9 @@ Public Class Ui
         Find(Of TextBox)(owner, box).Text = text
     End Sub
 
+    ''' <summary>Clicks a button, after the events that came before it, as a user's click is.</summary>
     Public Shared Sub Click(owner As Control, button As String)
+        Application.DoEvents()
         Find(Of Button)(owner, button).PerformClick()
     End Sub
 
@@ -145,6 +147,7 @@ Public Class Ui
             item = items.Cast(Of MenuItem).Single(Function(m) m.Text = caption)
             items = item.MenuItems
         Next
+        Application.DoEvents()
         item.PerformClick()
     End Sub
 
@@ -157,6 +160,7 @@ Public Class Ui
     ''' <summary>Selects the grid row whose first column holds id.</summary>
     Public Shared Sub SelectRow(owner As Control, grid As String, id As Integer)
         Dim all = Rows(owner, grid)
+        Application.DoEvents()
         Find(Of DataGrid)(owner, grid).CurrentRowIndex = Array.FindIndex(all, Function(r) CInt(r(0)) = id)
     End Sub
 
@@ -184,6 +188,37 @@ Public Class Ui
         MenuClick(clients, "База данных", "Создать")
         Return clients
     End Function
+
+    ''' <summary>Opens a per-client window with its button on the client list, for the client id.</summary>
+    Public Shared Function OpenFor(Of T As Form)(clients As frmClients, button As String, id As Integer) As T
+        SelectRow(clients, "dgrClients", id)
+        Click(clients, button)
+        Return OpenForm(Of T)()
+    End Function
+
+    ''' <summary>Adds a call through frmCalls and frmAddCall.</summary>
+    Public Sub AddCall(calls As frmCalls, day As String, person As String)
+        Fill(Of frmAddCall)(
+            Sub(f)
+                Type(f, "txtDateCall", day)
+                Type(f, "txtPerson", person)
+                Type(f, "txtResult", "договорились")
+                Click(f, "btnAdd")
+            End Sub)
+        Answer("Звонок клиенту добавлен успешно")
+        Click(calls, "btnAdd")
+    End Sub
+
+    ''' <summary>Adds a grey firm through frmXs and frmAddX.</summary>
+    Public Sub AddX(xs As frmXs, name As String)
+        Fill(Of frmAddX)(
+            Sub(f)
+                Type(f, "txtNameXs", name)
+                Click(f, "btnAdd")
+            End Sub)
+        Answer("Серая фирма добавлена успешно")
+        Click(xs, "btnAdd")
+    End Sub
 
     ''' <summary>Adds a client through "Добавить" and frmAddClient.</summary>
     Public Sub AddClient(clients As frmClients, name As String, Optional telephone As String = "")
