@@ -152,15 +152,14 @@ static SQLRETURN put_wstr(Diag *d, const char *s, SQLPOINTER buf, SQLLEN buflen,
 static int parse_date(const char *s, int *y, int *m, int *d)
 {
     static const int days[] = {31, 28, 31, 30, 31, 30, 31, 31, 30, 31, 30, 31};
-    int n = 0;
+    int year_at = 0, n = 0;
     char sep1, sep2;
-    while (*s == ' ') s++;
-    if (sscanf(s, "%2d%c%2d%c%4d%n", d, &sep1, m, &sep2, y, &n) != 5) return 0;
-    if (!strchr("./", sep1) || sep2 != sep1 || !isdigit((unsigned char)s[n - 1])) return 0;
-    if (!isdigit((unsigned char)s[0]) || n < 8 || !isdigit((unsigned char)s[n - 4])) return 0;
+    if (sscanf(s, " %2d%c%2d%c%n%4d%n", d, &sep1, m, &sep2, &year_at, y, &n) != 5
+        || !strchr("./", sep1) || sep2 != sep1 || n - year_at != 4 || (s[n] && s[n] != ' '))
+        return 0;
     for (s += n; *s; s++) /* a time after the date is allowed and left out */
         if (!isdigit((unsigned char)*s) && *s != ':' && *s != ' ') return 0;
-    if (*m < 1 || *m > 12 || *d < 1 || *y < 1) return 0;
+    if (*m < 1 || *m > 12 || *d < 1) return 0;
     int leap = (*y % 4 == 0 && *y % 100 != 0) || *y % 400 == 0;
     return *d <= days[*m - 1] + (*m == 2 && leap);
 }
@@ -498,9 +497,8 @@ SQLRETURN SQL_API SQLBindParameter(SQLHSTMT h, SQLUSMALLINT n, SQLSMALLINT io, S
     return SQL_SUCCESS;
 }
 
-SQLRETURN SQL_API SQLPrepareW(SQLHSTMT h, SQLWCHAR *text, SQLINTEGER len)
+static SQLRETURN prepare(Stmt *s, SQLWCHAR *text, SQLINTEGER len)
 {
-    Stmt *s = h;
     s->diag.state[0] = 0;
     close_cursor(s);
     sqlite3_finalize(s->st);
@@ -539,9 +537,8 @@ static SQLRETURN bind_params(Stmt *s)
     return SQL_SUCCESS;
 }
 
-SQLRETURN SQL_API SQLExecute(SQLHSTMT h)
+static SQLRETURN execute(Stmt *s)
 {
-    Stmt *s = h;
     SQLRETURN rc;
     s->diag.state[0] = 0;
     close_cursor(s);
@@ -567,8 +564,8 @@ SQLRETURN SQL_API SQLExecute(SQLHSTMT h)
 
 SQLRETURN SQL_API SQLExecDirectW(SQLHSTMT h, SQLWCHAR *text, SQLINTEGER len)
 {
-    SQLRETURN rc = SQLPrepareW(h, text, len);
-    return rc == SQL_SUCCESS ? SQLExecute(h) : rc;
+    SQLRETURN rc = prepare(h, text, len);
+    return rc == SQL_SUCCESS ? execute(h) : rc;
 }
 
 SQLRETURN SQL_API SQLNumResultCols(SQLHSTMT h, SQLSMALLINT *count)
