@@ -108,7 +108,7 @@ Public Class frmCalls
                                 "IdClient = " & IdClient.ToString & _
                                 " Order by DateCall Desc"
         ' Fill appends to the existing table, so it is cleared first. Clearing keeps the table, so
-        ' the grid binding to "Calls" stays valid.
+        ' the grid is bound to "Calls" again below.
         ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
         ' it unable to select another row.
         dgrCalls.DataSource = Nothing

@@ -107,8 +107,8 @@ Public Class frmPersons
                                     "FIO as 'ФИО', telephone as 'Контактный телефон', email as 'Электронная почта', " & _
                                     "addinfo as 'Дополнительные сведения' from PERSONS" & _
                                      " WHERE IdClient = " & IdClient.ToString
-        ' Clear removes the rows but keeps the "Persons" table, so the grid stays bound to the
-        ' same DataMember and shows the new rows.
+        ' Clear removes the rows but keeps the "Persons" table, so the grid is bound again to the
+        ' same DataMember below.
         ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
         ' it unable to select another row.
         dgrPersons.DataSource = Nothing

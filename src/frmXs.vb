@@ -128,8 +128,7 @@ Public Class frmXs
         DbfCommand.CommandText = "select IdXs as 'Номер серой фирмы', NameXs as 'Наименование серой фирмы'" & _
         ", AddInfo as 'Дополнительная информация' From Xs Where IdClient = " & Me.IdClient.ToString
 
-        ' Fill adds rows to the existing "Xs" table, so it is emptied first. The grid stays bound
-        ' to this same table and shows the new rows without rebinding.
+        ' Fill adds rows to the existing "Xs" table, so it is emptied first.
         ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
         ' it unable to select another row.
         dgrXs.DataSource = Nothing
