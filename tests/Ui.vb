@@ -157,6 +157,11 @@ Public Class Ui
         Return DirectCast(g.DataSource, DataSet).Tables(g.DataMember).Rows.Cast(Of DataRow).ToArray()
     End Function
 
+    ''' <summary>The values of one column of a DataGrid of the form.</summary>
+    Public Shared Function Column(owner As Control, grid As String, index As Integer) As Object()
+        Return Rows(owner, grid).Select(Function(r) r(index)).ToArray()
+    End Function
+
     ''' <summary>Selects the grid row whose first column holds id.</summary>
     Public Shared Sub SelectRow(owner As Control, grid As String, id As Integer)
         Dim all = Rows(owner, grid)
@@ -195,6 +200,51 @@ Public Class Ui
         Click(clients, button)
         Return OpenForm(Of T)()
     End Function
+
+    ''' <summary>Makes a database with the clients 1 "Рога и копыта" and 2 "Вектор", and opens a
+    ''' per-client window with its button for client 2.</summary>
+    Public Function OpenForSecondClient(Of T As Form)(button As String) As T
+        Dim clients = LogInToNewDatabase()
+        AddClient(clients, "Рога и копыта")
+        AddClient(clients, "Вектор")
+        Return OpenFor(Of T)(clients, button, 2)
+    End Function
+
+    ''' <summary>Adds a contact person through frmPersons and frmAddPerson.</summary>
+    Public Sub AddPerson(persons As frmPersons, fio As String, Optional telephone As String = "")
+        Fill(Of frmAddPerson)(
+            Sub(f)
+                Type(f, "txtFIO", fio)
+                Type(f, "txtTelephone", telephone)
+                Click(f, "btnAdd")
+            End Sub)
+        Answer("Контактное лицо добавлено успешно")
+        Click(persons, "btnAdd")
+    End Sub
+
+    ''' <summary>Adds an object through frmObjects and frmAddObject.</summary>
+    Public Sub AddObject(objects As frmObjects, address As String)
+        Fill(Of frmAddObject)(
+            Sub(f)
+                Type(f, "txtAddress", address)
+                Click(f, "btnAdd")
+            End Sub)
+        Answer("Объект клиента добавлено успешно")
+        Click(objects, "btnAdd")
+    End Sub
+
+    ''' <summary>Adds a meeting through frmMeets and frmAddMeet.</summary>
+    Public Sub AddMeet(meets As frmMeets, day As String, person As String)
+        Fill(Of frmAddMeet)(
+            Sub(f)
+                Type(f, "txtDateMeet", day)
+                Type(f, "txtPerson", person)
+                Type(f, "txtResult", "договор")
+                Click(f, "btnAdd")
+            End Sub)
+        Answer("Встреча с клиентом добавлена успешно")
+        Click(meets, "btnAdd")
+    End Sub
 
     ''' <summary>Adds a call through frmCalls and frmAddCall.</summary>
     Public Sub AddCall(calls As frmCalls, day As String, person As String)
