@@ -26,16 +26,9 @@ Public Class CallsTests
             Sub(ui)
                 Dim calls = ui.OpenForSecondClient(Of frmCalls)("btnCalls")
                 ui.AddCall(calls, "01/03/2008", "Сидоров")
-                ui.Fill(Of frmAddCall)(
-                    Sub(f)
-                        Ui.Type(f, "txtDateCall", "12/10/2007")
-                        Ui.Type(f, "txtPerson", "Петров")
-                        Ui.Type(f, "txtResult", "перезвонить")
-                        Ui.Type(f, "txtAddInfo", "после обеда")
-                        Ui.Click(f, "btnAdd")
-                    End Sub)
-                ui.Answer("Звонок клиенту добавлен успешно")
-                Ui.Click(calls, "btnAdd")
+                ui.Add(Of frmAddCall)(calls, "Звонок клиенту добавлен успешно",
+                                   "txtDateCall", "12/10/2007", "txtPerson", "Петров",
+                                   "txtResult", "перезвонить", "txtAddInfo", "после обеда")
                 Assert.Equal({2, #10/12/2007#, "Петров", "перезвонить", "после обеда"}, Ui.Rows(calls, "dgrCalls")(1).ItemArray)
             End Sub)
     End Sub

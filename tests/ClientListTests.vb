@@ -50,6 +50,8 @@ Public Class ClientListTests
                 Assert.NotSame(first, clients)
                 Assert.Equal({"РОГА И КОПЫТА", "ВЕКТОР"}, Names(clients))
                 Assert.Equal("111-11-11", Ui.Rows(clients, "dgrClients")(0)(2))
+                Assert.Equal({"Номер клиента", "Наименование клиента", "Контактный телефон", "Электронная почта", "Адрес", "Дополнительные сведения"},
+                             Ui.Rows(clients, "dgrClients")(0).Table.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
             End Sub)
     End Sub
 
@@ -63,7 +65,6 @@ Public Class ClientListTests
                 ui.AddCall(Ui.OpenFor(Of frmCalls)(clients, "btnCalls", 2), "12/10/2007", "Петров")
                 ui.Answer("База данных сжата успешно")
                 Ui.MenuClick(clients, "База данных", "Сжатие базы данных")
-                Assert.Single(ui.Messages.Where(Function(m) m.Contains("сжата")))
 
                 Dim again = ui.LogIn()
                 Assert.Equal({"РОГА И КОПЫТА", "ВЕКТОР"}, Names(again))
@@ -115,16 +116,9 @@ Public Class ClientListTests
         Ui.Run(
             Sub(ui)
                 Dim clients = ui.LogInToNewDatabase()
-                ui.Fill(Of frmAddClient)(
-                    Sub(f)
-                        Ui.Type(f, "txtNameClient", "Рога и копыта")
-                        Ui.Type(f, "txtTelephone", "111-11-11")
-                        Ui.Type(f, "txtEmail", "roga@example.ru")
-                        Ui.Type(f, "txtAddress", "Москва, ул. Ленина, 1")
-                        Ui.Click(f, "btnAdd")
-                    End Sub)
-                ui.Answer("Клиент добавлен успешно")
-                Ui.Click(clients, "btnAdd")
+                ui.Add(Of frmAddClient)(clients, "Клиент добавлен успешно",
+                                   "txtNameClient", "Рога и копыта", "txtTelephone", "111-11-11",
+                                   "txtEmail", "roga@example.ru", "txtAddress", "Москва, ул. Ленина, 1")
                 Assert.Equal({1, "РОГА И КОПЫТА", "111-11-11", "roga@example.ru", "Москва, ул. Ленина, 1", "-"},
                              Ui.Rows(clients, "dgrClients").Single().ItemArray)
             End Sub)

@@ -26,17 +26,10 @@ Public Class MeetsTests
             Sub(ui)
                 Dim meets = ui.OpenForSecondClient(Of frmMeets)("btnMeets")
                 ui.AddMeet(meets, "01/03/2008", "Сидоров")
-                ui.Fill(Of frmAddMeet)(
-                    Sub(f)
-                        Ui.Type(f, "txtDateMeet", "12/10/2007")
-                        Ui.Type(f, "txtPerson", "Петров")
-                        Ui.Type(f, "txtConcurents", "Копыта и рога")
-                        Ui.Type(f, "txtSkidki", "5%")
-                        Ui.Type(f, "txtResult", "перезвонить")
-                        Ui.Click(f, "btnAdd")
-                    End Sub)
-                ui.Answer("Встреча с клиентом добавлена успешно")
-                Ui.Click(meets, "btnAdd")
+                ui.Add(Of frmAddMeet)(meets, "Встреча с клиентом добавлена успешно",
+                                   "txtDateMeet", "12/10/2007", "txtPerson", "Петров",
+                                   "txtConcurents", "Копыта и рога", "txtSkidki", "5%",
+                                   "txtResult", "перезвонить")
                 Assert.Equal({2, #10/12/2007#, "Петров", "Копыта и рога", "5%", "перезвонить", "-"}, Ui.Rows(meets, "dgrMeets")(1).ItemArray)
             End Sub)
     End Sub

@@ -21,14 +21,8 @@ Public Class ObjectsTests
             Sub(ui)
                 Dim objects = ui.OpenForSecondClient(Of frmObjects)("btnObjects")
                 ui.AddObject(objects, "москва, ленина 1")
-                ui.Fill(Of frmAddObject)(
-                    Sub(f)
-                        Ui.Type(f, "txtAddress", "Тверь, Мира 2")
-                        Ui.Type(f, "txtAddInfo", "склад")
-                        Ui.Click(f, "btnAdd")
-                    End Sub)
-                ui.Answer("Объект клиента добавлено успешно")
-                Ui.Click(objects, "btnAdd")
+                ui.Add(Of frmAddObject)(objects, "Объект клиента добавлено успешно",
+                                   "txtAddress", "Тверь, Мира 2", "txtAddInfo", "склад")
                 Assert.Equal({2, "тверь, мира 2", "склад"}, Ui.Rows(objects, "dgrObjects")(1).ItemArray)
             End Sub)
     End Sub

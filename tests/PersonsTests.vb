@@ -21,16 +21,9 @@ Public Class PersonsTests
             Sub(ui)
                 Dim persons = ui.OpenForSecondClient(Of frmPersons)("btnPersons")
                 ui.AddPerson(persons, "Петров Пётр")
-                ui.Fill(Of frmAddPerson)(
-                    Sub(f)
-                        Ui.Type(f, "txtFIO", "Сидоров Иван")
-                        Ui.Type(f, "txtTelephone", "222-22-22")
-                        Ui.Type(f, "txtEmail", "sidorov@example.ru")
-                        Ui.Type(f, "txtAddInfo", "главный инженер")
-                        Ui.Click(f, "btnAdd")
-                    End Sub)
-                ui.Answer("Контактное лицо добавлено успешно")
-                Ui.Click(persons, "btnAdd")
+                ui.Add(Of frmAddPerson)(persons, "Контактное лицо добавлено успешно",
+                                   "txtFIO", "Сидоров Иван", "txtTelephone", "222-22-22",
+                                   "txtEmail", "sidorov@example.ru", "txtAddInfo", "главный инженер")
                 Assert.Equal({2, "Сидоров Иван", "222-22-22", "sidorov@example.ru", "главный инженер"},
                              Ui.Rows(persons, "dgrPersons")(1).ItemArray)
             End Sub)

@@ -13,9 +13,6 @@ Public Class Ui
 
     Public Const Password As String = "<ADMIN_PASSWORD>"
 
-    ''' <summary>The text of every message box answered, in order.</summary>
-    Public ReadOnly Messages As New List(Of String)
-
     Private Class Expectation
         Public Expected As String
         Public Matches As Func(Of Form, Boolean)
@@ -99,8 +96,6 @@ Public Class Ui
             Fail(top, New Exception("expected " & what & ", but " & If(MessageText(top), top.Name) & " was shown"))
             Return
         End If
-        Dim text = MessageText(top)
-        If text IsNot Nothing Then Messages.Add(text)
         Dim act = Expectations.Dequeue().Act
         ' Run outside Tick: Mono does not tick a timer again while its Tick runs, and the act may
         ' open a modal message box that the next tick has to answer.
@@ -210,75 +205,41 @@ Public Class Ui
         Return OpenFor(Of T)(clients, button, 2)
     End Function
 
-    ''' <summary>Adds a contact person through frmPersons and frmAddPerson.</summary>
-    Public Sub AddPerson(persons As frmPersons, fio As String, Optional telephone As String = "")
-        Fill(Of frmAddPerson)(
+    ''' <summary>Adds a row through the "Добавить" of a list window and its dialog T: types into the
+    ''' dialog's boxes, given as name and text pairs, clicks its "Добавить" and answers success.</summary>
+    Public Sub Add(Of T As Form)(list As Form, success As String, ParamArray boxes As String())
+        Fill(Of T)(
             Sub(f)
-                Type(f, "txtFIO", fio)
-                Type(f, "txtTelephone", telephone)
+                For i = 0 To boxes.Length - 2 Step 2
+                    Type(f, boxes(i), boxes(i + 1))
+                Next
                 Click(f, "btnAdd")
             End Sub)
-        Answer("Контактное лицо добавлено успешно")
-        Click(persons, "btnAdd")
+        Answer(success)
+        Click(list, "btnAdd")
     End Sub
 
-    ''' <summary>Adds an object through frmObjects and frmAddObject.</summary>
-    Public Sub AddObject(objects As frmObjects, address As String)
-        Fill(Of frmAddObject)(
-            Sub(f)
-                Type(f, "txtAddress", address)
-                Click(f, "btnAdd")
-            End Sub)
-        Answer("Объект клиента добавлено успешно")
-        Click(objects, "btnAdd")
-    End Sub
-
-    ''' <summary>Adds a meeting through frmMeets and frmAddMeet.</summary>
-    Public Sub AddMeet(meets As frmMeets, day As String, person As String)
-        Fill(Of frmAddMeet)(
-            Sub(f)
-                Type(f, "txtDateMeet", day)
-                Type(f, "txtPerson", person)
-                Type(f, "txtResult", "договор")
-                Click(f, "btnAdd")
-            End Sub)
-        Answer("Встреча с клиентом добавлена успешно")
-        Click(meets, "btnAdd")
-    End Sub
-
-    ''' <summary>Adds a call through frmCalls and frmAddCall.</summary>
-    Public Sub AddCall(calls As frmCalls, day As String, person As String)
-        Fill(Of frmAddCall)(
-            Sub(f)
-                Type(f, "txtDateCall", day)
-                Type(f, "txtPerson", person)
-                Type(f, "txtResult", "договорились")
-                Click(f, "btnAdd")
-            End Sub)
-        Answer("Звонок клиенту добавлен успешно")
-        Click(calls, "btnAdd")
-    End Sub
-
-    ''' <summary>Adds a grey firm through frmXs and frmAddX.</summary>
-    Public Sub AddX(xs As frmXs, name As String)
-        Fill(Of frmAddX)(
-            Sub(f)
-                Type(f, "txtNameXs", name)
-                Click(f, "btnAdd")
-            End Sub)
-        Answer("Серая фирма добавлена успешно")
-        Click(xs, "btnAdd")
-    End Sub
-
-    ''' <summary>Adds a client through "Добавить" and frmAddClient.</summary>
     Public Sub AddClient(clients As frmClients, name As String, Optional telephone As String = "")
-        Fill(Of frmAddClient)(
-            Sub(f)
-                Type(f, "txtNameClient", name)
-                Type(f, "txtTelephone", telephone)
-                Click(f, "btnAdd")
-            End Sub)
-        Answer("Клиент добавлен успешно")
-        Click(clients, "btnAdd")
+        Add(Of frmAddClient)(clients, "Клиент добавлен успешно", "txtNameClient", name, "txtTelephone", telephone)
+    End Sub
+
+    Public Sub AddPerson(persons As frmPersons, fio As String, Optional telephone As String = "")
+        Add(Of frmAddPerson)(persons, "Контактное лицо добавлено успешно", "txtFIO", fio, "txtTelephone", telephone)
+    End Sub
+
+    Public Sub AddObject(objects As frmObjects, address As String)
+        Add(Of frmAddObject)(objects, "Объект клиента добавлено успешно", "txtAddress", address)
+    End Sub
+
+    Public Sub AddCall(calls As frmCalls, day As String, person As String)
+        Add(Of frmAddCall)(calls, "Звонок клиенту добавлен успешно", "txtDateCall", day, "txtPerson", person, "txtResult", "договорились")
+    End Sub
+
+    Public Sub AddMeet(meets As frmMeets, day As String, person As String)
+        Add(Of frmAddMeet)(meets, "Встреча с клиентом добавлена успешно", "txtDateMeet", day, "txtPerson", person, "txtResult", "договор")
+    End Sub
+
+    Public Sub AddX(xs As frmXs, name As String)
+        Add(Of frmAddX)(xs, "Серая фирма добавлена успешно", "txtNameXs", name)
     End Sub
 End Class

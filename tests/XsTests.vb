@@ -21,14 +21,8 @@ Public Class XsTests
             Sub(ui)
                 Dim xs = ui.OpenForSecondClient(Of frmXs)("btnX")
                 ui.AddX(xs, "Тень")
-                ui.Fill(Of frmAddX)(
-                    Sub(f)
-                        Ui.Type(f, "txtNameXs", "Полутень")
-                        Ui.Type(f, "txtAddInfo", "через неё оплата")
-                        Ui.Click(f, "btnAdd")
-                    End Sub)
-                ui.Answer("Серая фирма добавлена успешно")
-                Ui.Click(xs, "btnAdd")
+                ui.Add(Of frmAddX)(xs, "Серая фирма добавлена успешно",
+                                   "txtNameXs", "Полутень", "txtAddInfo", "через неё оплата")
                 Assert.Equal({2, "ПОЛУТЕНЬ", "через неё оплата"}, Ui.Rows(xs, "dgrXs")(1).ItemArray)
             End Sub)
     End Sub
