@@ -118,31 +118,27 @@ static size_t to_utf16(const char *s, SQLWCHAR **out)
     return k;
 }
 
+static SQLRETURN truncated(Diag *d)
+{
+    fail(d, "01004", "String data, right truncated");
+    return SQL_SUCCESS_WITH_INFO;
+}
+
 /* Copies a UTF-8 string out as SQLWCHAR text; buflen and *outlen count bytes when bytes is set,
  * else characters. */
-static SQLRETURN put_wstr(Diag *d, const char *s, SQLPOINTER buf, SQLLEN buflen, void *outlen,
-                          int outlen_is_small, int bytes)
+static SQLRETURN put_wstr(Diag *d, const char *s, SQLPOINTER buf, SQLLEN buflen,
+                          SQLSMALLINT *outlen, int bytes)
 {
     SQLWCHAR *w;
     size_t n = to_utf16(s, &w), room = buf ? (size_t)(bytes ? buflen / 2 : buflen) : 0;
-    SQLRETURN rc = SQL_SUCCESS;
-    if (buf && room > 0) {
+    if (room > 0) {
         size_t k = n < room ? n : room - 1;
         memcpy(buf, w, k * sizeof(SQLWCHAR));
         ((SQLWCHAR *)buf)[k] = 0;
     }
-    if (n >= room && buf) {
-        snprintf(d->state, sizeof d->state, "01004");
-        snprintf(d->msg, sizeof d->msg, "[dBASE stand-in] String data, right truncated");
-        rc = SQL_SUCCESS_WITH_INFO;
-    }
-    if (outlen) {
-        SQLLEN v = (SQLLEN)(bytes ? n * 2 : n);
-        if (outlen_is_small) *(SQLSMALLINT *)outlen = (SQLSMALLINT)v;
-        else *(SQLINTEGER *)outlen = (SQLINTEGER)v;
-    }
     free(w);
-    return rc;
+    if (outlen) *outlen = (SQLSMALLINT)(bytes ? n * 2 : n);
+    return buf && n >= room ? truncated(d) : SQL_SUCCESS;
 }
 
 /* ---- DATE columns: DD.MM.YYYY text ---- */
@@ -459,7 +455,7 @@ SQLRETURN SQL_API SQLDriverConnectW(SQLHDBC h, SQLHWND hwnd, SQLWCHAR *in, SQLSM
     sqlite3_create_function(c->db, "dbf_date", 1, SQLITE_UTF8 | SQLITE_DETERMINISTIC, NULL,
                             dbf_date, NULL, NULL);
     sqlite3_create_collation(c->db, "DBFDATE", SQLITE_UTF8, NULL, dbf_date_collate);
-    if (out) put_wstr(&c->diag, conn, out, outmax, outlen, 1, 0);
+    if (out) put_wstr(&c->diag, conn, out, outmax, outlen, 0);
     free(conn);
     return SQL_SUCCESS;
 }
@@ -478,7 +474,7 @@ SQLRETURN SQL_API SQLGetInfoW(SQLHDBC h, SQLUSMALLINT type, SQLPOINTER value, SQ
     Dbc *c = h;
     const char *text = type == SQL_DRIVER_ODBC_VER ? "03.00"
                      : type == SQL_DRIVER_NAME ? "libdbaseodbc.so" : NULL;
-    if (text) return put_wstr(&c->diag, text, value, max, len, 1, 1);
+    if (text) return put_wstr(&c->diag, text, value, max, len, 1);
     if (value) *(SQLUINTEGER *)value = 0;
     if (len) *len = sizeof(SQLUINTEGER);
     return SQL_SUCCESS;
@@ -605,7 +601,7 @@ SQLRETURN SQL_API SQLColAttributeW(SQLHSTMT h, SQLUSMALLINT col, SQLUSMALLINT fi
     Stmt *s = h;
     if (check_column(s, col) != SQL_SUCCESS) return SQL_ERROR;
     if (field == SQL_DESC_NAME || field == SQL_DESC_LABEL)
-        return put_wstr(&s->diag, sqlite3_column_name(s->st, col - 1), text, max, len, 1, 1);
+        return put_wstr(&s->diag, sqlite3_column_name(s->st, col - 1), text, max, len, 1);
     if (num) *num = field == SQL_DESC_CONCISE_TYPE ? column_type(s, col - 1) : 0;
     return SQL_SUCCESS;
 }
@@ -647,11 +643,8 @@ static SQLRETURN get_text(Stmt *s, int col, const char *text, SQLPOINTER buf, SQ
     }
     if (ind) *ind = left;
     s->getdata_off += n;
-    if (n < left) {
-        snprintf(s->diag.state, sizeof s->diag.state, "01004");
-        snprintf(s->diag.msg, sizeof s->diag.msg, "[dBASE stand-in] String data, right truncated");
-        rc = SQL_SUCCESS_WITH_INFO;
-    } else if (!total) s->getdata_off = 1; /* an empty string is handed out once */
+    if (n < left) rc = truncated(&s->diag);
+    else if (!total) s->getdata_off = 1; /* an empty string is handed out once */
     free(w);
     return rc;
 }
@@ -701,7 +694,7 @@ SQLRETURN SQL_API SQLGetDiagRecW(SQLSMALLINT type, SQLHANDLE h, SQLSMALLINT rec,
     if (!d || rec != 1 || !d->state[0]) return SQL_NO_DATA;
     if (state) for (int i = 0; i < 6; i++) state[i] = (SQLWCHAR)d->state[i];
     if (native) *native = 0;
-    put_wstr(d, d->msg, msg, max, len, 1, 0);
+    put_wstr(d, d->msg, msg, max, len, 0);
     return SQL_SUCCESS;
 }
 
