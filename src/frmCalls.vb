@@ -109,10 +109,11 @@ Public Class frmCalls
                                 " Order by DateCall Desc"
         ' Fill appends to the existing table, so it is cleared first. Clearing keeps the table, so
         ' the grid is bound to "Calls" again below.
-        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
-        ' it unable to select another row.
-        dgrCalls.DataSource = Nothing
+        ' Cleared while still bound, so that Mono's DataGrid drops its selected rows with
+        ' them; then unbound while it refills: rows that reach it while it is bound leave it
+        ' unable to select another row.
         dsCalls.Clear()
+        dgrCalls.DataSource = Nothing
         daCalls.Fill(dsCalls, "Calls")
         dgrCalls.SetDataBinding(dsCalls, "Calls")
     End Sub
@@ -133,7 +134,8 @@ Public Class frmCalls
         intCount = CShort(DbfCommand.ExecuteScalar)
         ' CurrentRowIndex is -1 when the grid has no current row. The count checks the database,
         ' and the index checks the grid.
-        If intCount = 0 Or dgrCalls.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If intCount = 0 Or dgrCalls.CurrentRowIndex < 0 Or dsCalls.Tables("Calls").Rows.Count = 0 Then
             MsgBox("Нет звонков клиенту для редактирования", MsgBoxStyle.Information, "Редактирование информации о звонках клиенту")
             Return
         End If
@@ -157,7 +159,8 @@ Public Class frmCalls
         End If
         DbfCommand.CommandText = "Select count(*) from Calls where IdClient =" & IdClient.ToString
         intCount = CShort(DbfCommand.ExecuteScalar)
-        If intCount = 0 Or dgrCalls.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If intCount = 0 Or dgrCalls.CurrentRowIndex < 0 Or dsCalls.Tables("Calls").Rows.Count = 0 Then
             MsgBox("Нет звонков для удаления", MsgBoxStyle.Information, "Удаление информации о звонке клиенту")
             Return
         End If
@@ -223,8 +226,9 @@ Public Class frmCalls
             ' before setting them when the first open failed.
             DbfCommand.Connection = DbfConnection
             ' The table is cleared before Fill. If Fill then fails, the grid is left empty.
-            dgrCalls.DataSource = Nothing
+            ' Cleared while still bound, so that Mono's DataGrid drops its selected rows with them.
             dsCalls.Clear()
+            dgrCalls.DataSource = Nothing
             daCalls.SelectCommand = DbfCommand
             Try
                 daCalls.Fill(dsCalls, "Calls")

@@ -457,8 +457,9 @@ Public Class frmClients
             End Try
             MyDBF.Connection = OdbcConnection1
             ' Cleared so the results replace the grid rows instead of being appended to them.
-            dgrClients.DataSource = Nothing
+            ' Cleared while still bound, so that Mono's DataGrid drops its selected rows with them.
             dsClients.Clear()
+            dgrClients.DataSource = Nothing
             daClients.SelectCommand = MyDBF
             Try
                 daClients.Fill(dsClients, "Clients")
@@ -507,10 +508,11 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "select idclient as 'Номер клиента', nameclient as 'Наименование клиента', telephone as 'Контактный телефон', email as 'Электронная почта', address as 'Адрес', addinfo as 'Дополнительные сведения' from CLIENTS"
         ' Cleared before filling so the reload replaces the rows instead of appending them.
-        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
-        ' it unable to select another row.
-        dgrClients.DataSource = Nothing
+        ' Cleared while still bound, so that Mono's DataGrid drops its selected rows with
+        ' them; then unbound while it refills: rows that reach it while it is bound leave it
+        ' unable to select another row.
         dsClients.Clear()
+        dgrClients.DataSource = Nothing
         daClients.Fill(dsClients, "Clients")
         dgrClients.SetDataBinding(dsClients, "Clients")
     End Sub
@@ -537,7 +539,8 @@ Public Class frmClients
         ' The count is converted to Int16, so more than 32767 rows overflows and throws. The same
         ' applies in the other handlers that use this check.
         cnt = MyDBF.ExecuteScalar
-        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для удаления", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Удаление информации о клиенте")
             Exit Sub
         End If
@@ -859,7 +862,8 @@ Public Class frmClients
         ' Same empty-table and no-selection guard as in delete.
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для обновления информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Обновление информации о клиенте")
             Exit Sub
         End If
@@ -890,7 +894,8 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для просмотра информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Просмотр информации о клиенте")
             Exit Sub
         End If
@@ -921,7 +926,8 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для просмотра информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Просмотр информации о клиенте")
             Exit Sub
         End If
@@ -947,7 +953,8 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для просмотра информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Просмотр информации о клиенте")
             Exit Sub
         End If
@@ -976,7 +983,8 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для просмотра информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Просмотр информации о клиенте")
             Exit Sub
         End If
@@ -1005,7 +1013,8 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для просмотра информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Просмотр информации о клиенте")
             Exit Sub
         End If
@@ -1058,8 +1067,9 @@ Public Class frmClients
                 End Try
             End If
             MyDBF.Connection = OdbcConnection1
-            dgrClients.DataSource = Nothing
+            ' Cleared while still bound, so that Mono's DataGrid drops its selected rows with them.
             dsClients.Clear()
+            dgrClients.DataSource = Nothing
             daClients.SelectCommand = MyDBF
             Try
                 daClients.Fill(dsClients, "Clients")

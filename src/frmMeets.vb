@@ -98,10 +98,11 @@ Public Class frmMeets
         DbfCommand.CommandText = "select IdMeet as 'Номер встречи', DATEMEET as 'Дата встречи', Person as 'Контактное лицо клиента', Concurents as 'Конкуренты', Skidki as 'Скидки', result as 'Итоги встречи', addinfo as 'Дополнительные сведения' from Meets WHERE IdClient = " & IdClient.ToString & " Order by DateMeet Desc"
         ' The table has no primary key, so Fill would append a second copy of every row unless the
         ' table is emptied first.
-        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
-        ' it unable to select another row.
-        dgrMeets.DataSource = Nothing
+        ' Cleared while still bound, so that Mono's DataGrid drops its selected rows with
+        ' them; then unbound while it refills: rows that reach it while it is bound leave it
+        ' unable to select another row.
         dsMeets.Clear()
+        dgrMeets.DataSource = Nothing
         daMeets.Fill(dsMeets, "Meets")
         dgrMeets.SetDataBinding(dsMeets, "Meets")
     End Sub
@@ -122,7 +123,8 @@ Public Class frmMeets
         iCount = DbfCommand.ExecuteScalar
         ' CurrentRowIndex is -1 when the grid has no current row. Either condition stops the edit
         ' before column 0 is read.
-        If iCount = 0 Or dgrMeets.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If iCount = 0 Or dgrMeets.CurrentRowIndex < 0 Or dsMeets.Tables("Meets").Rows.Count = 0 Then
             MsgBox("Нет встреч с клиентом для редактирования", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Редактирование информации о встречах с клиентом")
         Else
             ofrmEditMeet.DbfConnection = DbfConnection
@@ -149,7 +151,8 @@ Public Class frmMeets
         iCount = DbfCommand.ExecuteScalar
         ' Same guard as in edit: no meetings in the database, or no row selected in the grid,
         ' means there is nothing to delete.
-        If iCount = 0 Or dgrMeets.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If iCount = 0 Or dgrMeets.CurrentRowIndex < 0 Or dsMeets.Tables("Meets").Rows.Count = 0 Then
             MsgBox("Нет встреч для удаления", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Удаление встречи с клиентом")
         Else
             If MessageBox.Show("Встреча будет удалена из базы данных." & vbCrLf & vbCrLf & "Продолжить?", "Удаление встречи с клиентом", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.Yes Then
@@ -205,8 +208,9 @@ Public Class frmMeets
                 End Try
             End If
             DbfCommand.Connection = DbfConnection
-            dgrMeets.DataSource = Nothing
+            ' Cleared while still bound, so that Mono's DataGrid drops its selected rows with them.
             dsMeets.Clear()
+            dgrMeets.DataSource = Nothing
             daMeets.SelectCommand = DbfCommand
             Try
                 daMeets.Fill(dsMeets, "Meets")

@@ -113,10 +113,11 @@ Public Class frmObjects
         DbfCommand.CommandText = "select IdObject as 'Номер объекта', Address as 'Адрес объекта', addinfo as 'Дополнительные сведения' from Objects WHERE IdClient = " & Me.IdClient.ToString
         ' Reuses daObjects, whose SelectCommand is DbfCommand as set in Load. Setting CommandText
         ' drops any address filter from Find, so the full list is shown again.
-        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
-        ' it unable to select another row.
-        Me.dgrObjects.DataSource = Nothing
+        ' Cleared while still bound, so that Mono's DataGrid drops its selected rows with
+        ' them; then unbound while it refills: rows that reach it while it is bound leave it
+        ' unable to select another row.
         Me.dsObjects.Clear()
+        Me.dgrObjects.DataSource = Nothing
         Me.daObjects.Fill(Me.dsObjects, "Objects")
         Me.dgrObjects.SetDataBinding(Me.dsObjects, "Objects")
 
@@ -145,7 +146,8 @@ Public Class frmObjects
 
         ' CurrentRowIndex is below zero when the grid has no current row, for example after a
         ' search finds nothing.
-        If CountObjects = 0 Or Me.dgrObjects.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If CountObjects = 0 Or Me.dgrObjects.CurrentRowIndex < 0 Or Me.dsObjects.Tables("Objects").Rows.Count = 0 Then
             MsgBox("Нет объектов для редактирования", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, "Редактирование информации об объекте клиента")
             Exit Sub
         End If
@@ -180,7 +182,8 @@ Public Class frmObjects
         DbfCommand.CommandText = "Select count(*) from Objects where IdClient =" & Me.IdClient.ToString
         CountObjects = DbfCommand.ExecuteScalar()
 
-        If CountObjects = 0 Or Me.dgrObjects.CurrentRowIndex < 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        If CountObjects = 0 Or Me.dgrObjects.CurrentRowIndex < 0 Or Me.dsObjects.Tables("Objects").Rows.Count = 0 Then
             MsgBox("Нет объектов для удаления", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, "Удаление объекта клиента")
             Exit Sub
         End If
@@ -237,8 +240,9 @@ Public Class frmObjects
             DbfCommand.Connection = DbfConnection
             ' Cleared before Fill so the search result replaces the rows instead of being added to
             ' them.
-            Me.dgrObjects.DataSource = Nothing
+            ' Cleared while still bound, so that Mono's DataGrid drops its selected rows with them.
             Me.dsObjects.Clear()
+            Me.dgrObjects.DataSource = Nothing
             Me.daObjects.SelectCommand = DbfCommand
 
             Try

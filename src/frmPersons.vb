@@ -109,10 +109,11 @@ Public Class frmPersons
                                      " WHERE IdClient = " & IdClient.ToString
         ' Clear removes the rows but keeps the "Persons" table, so the grid is bound again to the
         ' same DataMember below.
-        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
-        ' it unable to select another row.
-        dgrPersons.DataSource = Nothing
+        ' Cleared while still bound, so that Mono's DataGrid drops its selected rows with
+        ' them; then unbound while it refills: rows that reach it while it is bound leave it
+        ' unable to select another row.
         dsPersons.Clear()
+        dgrPersons.DataSource = Nothing
         ' This works only because Load set DbfCommand as daPersons.SelectCommand, so changing
         ' CommandText above changes what the adapter fills. If this form ever gets its own command
         ' object, it must be assigned to the adapter here.

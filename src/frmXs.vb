@@ -129,10 +129,11 @@ Public Class frmXs
         ", AddInfo as 'Дополнительная информация' From Xs Where IdClient = " & Me.IdClient.ToString
 
         ' Fill adds rows to the existing "Xs" table, so it is emptied first.
-        ' Unbound while it refills: rows that reach Mono's DataGrid while it is bound leave
-        ' it unable to select another row.
-        dgrXs.DataSource = Nothing
+        ' Cleared while still bound, so that Mono's DataGrid drops its selected rows with
+        ' them; then unbound while it refills: rows that reach it while it is bound leave it
+        ' unable to select another row.
         dsXs.Clear()
+        dgrXs.DataSource = Nothing
 
         ' daXs.SelectCommand is DbfCommand itself, and the edit and delete handlers leave a count
         ' or DELETE in its text, so the select text must be set again before this Fill.

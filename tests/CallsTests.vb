@@ -123,6 +123,13 @@ Public Class CallsTests
                 ui.Answer("Возможно Вы ошиблись в формета даты")
                 Ui.Click(calls, "btnEdit")
                 Assert.Equal({#10/12/2007#}, Dates(calls, "dgrCalls"))
+
+                Ui.Type(calls, "TextBox1", "abc")
+                Ui.Click(calls, "btnFind")
+                ui.Answer("Нет звонков клиенту для редактирования")
+                Ui.Click(calls, "btnEdit")
+                ui.Answer("Нет звонков для удаления")
+                Ui.Click(calls, "btnDelete")
             End Sub)
     End Sub
 End Class

@@ -185,6 +185,40 @@ Public Class ClientListTests
                     End Sub)
                 Ui.Click(clients, "btnAdd")
                 Assert.Empty(Ui.Rows(clients, "dgrClients"))
+
+                ui.AddClient(clients, "Рога и копыта")
+                Ui.Type(clients, "txtName", "zzz")
+                Ui.Click(clients, "btnFind")
+                ui.Answer("Нет клиентов для обновления информации")
+                Ui.Click(clients, "btnEdit")
+                ui.Answer("Нет клиентов для удаления")
+                Ui.Click(clients, "btnDelete")
+                For Each name In {"btnPersons", "btnObjects", "btnCalls", "btnMeets", "btnX"}
+                    ui.Answer("Нет клиентов для просмотра информации")
+                    Ui.Click(clients, name)
+                Next
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ARowHeaderClickAfterTheListShrinksSelectsThatRow()
+        Ui.Run(
+            Sub(ui)
+                Dim clients = ui.LogInToNewDatabase()
+                ui.AddClient(clients, "Рога и копыта")
+                ui.AddClient(clients, "Вектор")
+                ui.AddClient(clients, "Рогатка")
+                ui.AddX(Ui.OpenFor(Of frmXs)(clients, "btnX", 1), "Тень")
+                Ui.SelectRow(clients, "dgrClients", 3)
+                ui.Answer("будет удален", DialogResult.Yes)
+                ui.Answer("Вы уверены", DialogResult.Yes)
+                ui.Answer("Клиент удален успешно")
+                Ui.Click(clients, "btnDelete")
+                Ui.SelectRow(clients, "dgrClients", 2)
+                Ui.Type(clients, "TextBox1", "тень")
+                Ui.Click(clients, "Button1")
+                Ui.SelectRow(clients, "dgrClients", 1)
+                Assert.True(Ui.Find(Of DataGrid)(clients, "dgrClients").IsSelected(0))
             End Sub)
     End Sub
 

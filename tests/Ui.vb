@@ -157,11 +157,14 @@ Public Class Ui
         Return Rows(owner, grid).Select(Function(r) r(index)).ToArray()
     End Function
 
-    ''' <summary>Selects the grid row whose first column holds id.</summary>
+    ''' <summary>Selects the grid row whose first column holds id by a click on its row header.</summary>
     Public Shared Sub SelectRow(owner As Control, grid As String, id As Integer)
         Dim all = Rows(owner, grid)
+        Dim g = Find(Of DataGrid)(owner, grid)
         Application.DoEvents()
-        Find(Of DataGrid)(owner, grid).CurrentRowIndex = Array.FindIndex(all, Function(r) CInt(r(0)) = id)
+        Dim cell = g.GetCellBounds(Array.FindIndex(all, Function(r) CInt(r(0)) = id), 0)
+        Dim down = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        down.Invoke(g, {New MouseEventArgs(MouseButtons.Left, 1, cell.X - 4, cell.Y + cell.Height \ 2, 0)})
     End Sub
 
     Public Shared Function OpenForm(Of T As Form)() As T
