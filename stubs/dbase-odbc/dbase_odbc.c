@@ -151,11 +151,12 @@ static int parse_date(const char *s, int *y, int *m, int *d)
     int year_at = 0, n = 0;
     char sep1, sep2;
     if (sscanf(s, " %2d%c%2d%c%n%4d%n", d, &sep1, m, &sep2, &year_at, y, &n) != 5
-        || !strchr("./", sep1) || sep2 != sep1 || n - year_at != 4 || (s[n] && s[n] != ' '))
+        || !strchr("./", sep1) || sep2 != sep1 || n - year_at != 4 || (s[n] && s[n] != ' ')
+        || !isdigit((unsigned char)s[year_at])) /* a dBASE year is four digits, from 0001 on */
         return 0;
     for (s += n; *s; s++) /* a time after the date is allowed and left out */
         if (!isdigit((unsigned char)*s) && *s != ':' && *s != ' ') return 0;
-    if (*m < 1 || *m > 12 || *d < 1) return 0;
+    if (*y < 1 || *m < 1 || *m > 12 || *d < 1) return 0;
     int leap = (*y % 4 == 0 && *y % 100 != 0) || *y % 400 == 0;
     return *d <= days[*m - 1] + (*m == 2 && leap);
 }
