@@ -17,7 +17,7 @@ if [ -z "${DISPLAY:-}" ]; then
     export DISPLAY=":$(cat "$displays")"
 fi
 case "${1:-}" in
-    test) shift; dotnet test tests "$@" ;;
+    test) shift; dotnet build -v q tests && mono tests/bin/Debug/net48/xunit.console.exe tests/bin/Debug/net48/Clientdb.Tests.dll -noappdomain "$@" ;;
     start) dotnet build -v q src && mono src/bin/Debug/net48/Clientdb.exe ;;
     *) echo "usage: $0 test|start" >&2; exit 2 ;;
 esac
