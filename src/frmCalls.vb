@@ -134,7 +134,7 @@ Public Class frmCalls
         intCount = CShort(DbfCommand.ExecuteScalar)
         ' CurrentRowIndex is -1 when the grid has no current row. The count checks the database,
         ' and the index checks the grid.
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If intCount = 0 Or dgrCalls.CurrentRowIndex < 0 Or dsCalls.Tables("Calls").Rows.Count = 0 Then
             MsgBox("Нет звонков клиенту для редактирования", MsgBoxStyle.Information, "Редактирование информации о звонках клиенту")
             Return
@@ -159,7 +159,7 @@ Public Class frmCalls
         End If
         DbfCommand.CommandText = "Select count(*) from Calls where IdClient =" & IdClient.ToString
         intCount = CShort(DbfCommand.ExecuteScalar)
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If intCount = 0 Or dgrCalls.CurrentRowIndex < 0 Or dsCalls.Tables("Calls").Rows.Count = 0 Then
             MsgBox("Нет звонков для удаления", MsgBoxStyle.Information, "Удаление информации о звонке клиенту")
             Return

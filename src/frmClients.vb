@@ -539,7 +539,7 @@ Public Class frmClients
         ' The count is converted to Int16, so more than 32767 rows overflows and throws. The same
         ' applies in the other handlers that use this check.
         cnt = MyDBF.ExecuteScalar
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для удаления", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Удаление информации о клиенте")
             Exit Sub
@@ -862,7 +862,7 @@ Public Class frmClients
         ' Same empty-table and no-selection guard as in delete.
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для обновления информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Обновление информации о клиенте")
             Exit Sub
@@ -894,7 +894,7 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для просмотра информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Просмотр информации о клиенте")
             Exit Sub
@@ -926,7 +926,7 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для просмотра информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Просмотр информации о клиенте")
             Exit Sub
@@ -953,7 +953,7 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для просмотра информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Просмотр информации о клиенте")
             Exit Sub
@@ -983,7 +983,7 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для просмотра информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Просмотр информации о клиенте")
             Exit Sub
@@ -1013,7 +1013,7 @@ Public Class frmClients
         End If
         MyDBF.CommandText = "Select count(*) from Clients"
         cnt = MyDBF.ExecuteScalar
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If cnt = 0 Or dgrClients.CurrentRowIndex < 0 Or dsClients.Tables("Clients").Rows.Count = 0 Then
             MsgBox("Нет клиентов для просмотра информации", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Просмотр информации о клиенте")
             Exit Sub

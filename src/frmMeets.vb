@@ -123,7 +123,7 @@ Public Class frmMeets
         iCount = DbfCommand.ExecuteScalar
         ' CurrentRowIndex is -1 when the grid has no current row. Either condition stops the edit
         ' before column 0 is read.
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If iCount = 0 Or dgrMeets.CurrentRowIndex < 0 Or dsMeets.Tables("Meets").Rows.Count = 0 Then
             MsgBox("Нет встреч с клиентом для редактирования", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Редактирование информации о встречах с клиентом")
         Else
@@ -151,7 +151,7 @@ Public Class frmMeets
         iCount = DbfCommand.ExecuteScalar
         ' Same guard as in edit: no meetings in the database, or no row selected in the grid,
         ' means there is nothing to delete.
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If iCount = 0 Or dgrMeets.CurrentRowIndex < 0 Or dsMeets.Tables("Meets").Rows.Count = 0 Then
             MsgBox("Нет встреч для удаления", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Удаление встречи с клиентом")
         Else

@@ -146,7 +146,7 @@ Public Class frmObjects
 
         ' CurrentRowIndex is below zero when the grid has no current row, for example after a
         ' search finds nothing.
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If CountObjects = 0 Or Me.dgrObjects.CurrentRowIndex < 0 Or Me.dsObjects.Tables("Objects").Rows.Count = 0 Then
             MsgBox("Нет объектов для редактирования", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, "Редактирование информации об объекте клиента")
             Exit Sub
@@ -182,7 +182,7 @@ Public Class frmObjects
         DbfCommand.CommandText = "Select count(*) from Objects where IdClient =" & Me.IdClient.ToString
         CountObjects = DbfCommand.ExecuteScalar()
 
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so the rows count too.
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
         If CountObjects = 0 Or Me.dgrObjects.CurrentRowIndex < 0 Or Me.dsObjects.Tables("Objects").Rows.Count = 0 Then
             MsgBox("Нет объектов для удаления", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, "Удаление объекта клиента")
             Exit Sub
