@@ -18,7 +18,9 @@ Public Class frmAuth
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' Авторизация пользователей программы
-        If txtPass.Text.ToString = "<ADMIN_PASSWORD>" Then
+        ' The password is the setting "Password" in the program's own .config file (Clientdb.exe.config),
+        ' so it can be changed there without a rebuild.
+        If txtPass.Text.ToString = Configuration.ConfigurationManager.OpenExeConfiguration(GetType(frmAuth).Assembly.Location).AppSettings.Settings("Password").Value Then
             ' Открываем список клиентов
             Dim Clients As New frmClients
             ' The form is hidden below rather than closed, because closing the main form passed to
