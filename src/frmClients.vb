@@ -568,7 +568,8 @@ Public Class frmClients
     ''' Compacts each table in five steps: copy it to a _TEMP table, drop the original, copy it
     ''' back, rebuild its indexes, then drop the copy. The copy reads only rows still present, so
     ''' the rebuilt file holds just the current rows. Each step has its own Try, so a failed step is
-    ''' reported and the next one still runs. The order matters: the original is only dropped after
+    ''' reported and the next one still runs, except the first copy: when it fails (a _TEMP table
+    ''' left from an earlier run, say), the compaction stops, so the original is only dropped after
     ''' its copy exists.
     ''' </summary>
     Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
@@ -591,6 +592,8 @@ Public Class frmClients
             MyDBF.ExecuteNonQuery()
         Catch excP As Exception
             MsgBox(excP.ToString())
+            ' With no copy the table is not dropped: the compaction stops here.
+            Exit Sub
         End Try
         MyDBF.CommandText = "DROP TABLE Calls "
         Try
@@ -639,6 +642,7 @@ Public Class frmClients
             MyDBF.ExecuteNonQuery()
         Catch excP As Exception
             MsgBox(excP.ToString())
+            Exit Sub
         End Try
         MyDBF.CommandText = "DROP TABLE Clients "
         Try
@@ -678,6 +682,7 @@ Public Class frmClients
             MyDBF.ExecuteNonQuery()
         Catch excP As Exception
             MsgBox(excP.ToString())
+            Exit Sub
         End Try
         MyDBF.CommandText = "DROP TABLE Meets "
         Try
@@ -724,6 +729,7 @@ Public Class frmClients
             MyDBF.ExecuteNonQuery()
         Catch excP As Exception
             MsgBox(excP.ToString())
+            Exit Sub
         End Try
         MyDBF.CommandText = "DROP TABLE OBJECTS "
         Try
@@ -763,6 +769,7 @@ Public Class frmClients
             MyDBF.ExecuteNonQuery()
         Catch excP As Exception
             MsgBox(excP.ToString())
+            Exit Sub
         End Try
         MyDBF.CommandText = "DROP TABLE PERSONS "
         Try
@@ -802,6 +809,7 @@ Public Class frmClients
             MyDBF.ExecuteNonQuery()
         Catch excP As Exception
             MsgBox(excP.ToString())
+            Exit Sub
         End Try
         MyDBF.CommandText = "DROP TABLE XS "
         Try
@@ -840,7 +848,8 @@ Public Class frmClients
             MsgBox(excP.ToString)
         End Try
 
-        ' Shown whatever errors were reported above, and the grid is not reloaded afterwards.
+        ' Shown whatever errors other steps than the first copies reported above, and the grid is
+        ' not reloaded afterwards.
         MsgBox("База данных сжата успешно", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Сжатие базы данных")
     End Sub
 

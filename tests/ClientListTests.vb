@@ -72,6 +72,13 @@ Public Class ClientListTests
                 Assert.Equal(New Date(2007, 10, 12), calls.Single()(1))
                 ui.AddClient(again, "Третий")
                 Assert.Equal(3, Ui.Rows(again, "dgrClients").Last()(0))
+
+                ' A copy left from an earlier run stops the compaction before it drops Calls.
+                Ui.Sql("SELECT * INTO CALLS_TEMP FROM Calls")
+                ui.AddCall(Ui.OpenFor(Of frmCalls)(again, "btnCalls", 2), "13/10/2007", "Сидоров")
+                ui.Answer("""CALLS_TEMP"" already exists")
+                Ui.MenuClick(again, "База данных", "Сжатие базы данных")
+                Assert.Equal(2, Ui.Rows(Ui.OpenFor(Of frmCalls)(again, "btnCalls", 2), "dgrCalls").Length)
             End Sub)
     End Sub
 

@@ -167,6 +167,14 @@ Public Class Ui
         down.Invoke(g, {New MouseEventArgs(MouseButtons.Left, 1, cell.X - 4, cell.Y + cell.Height \ 2, 0)})
     End Sub
 
+    ''' <summary>Runs a statement on the program's database through the data source, beside the program.</summary>
+    Public Shared Sub Sql(statement As String)
+        Using db As New Odbc.OdbcConnection("DSN=dBASE Files;DefaultDir=" & Path.Combine(Application.StartupPath, "db"))
+            db.Open()
+            Call New Odbc.OdbcCommand(statement, db).ExecuteNonQuery()
+        End Using
+    End Sub
+
     Public Shared Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().Last()
     End Function
