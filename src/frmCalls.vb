@@ -48,10 +48,12 @@ Public Class frmCalls
                 ' prefix is shown.
                 lblNameClient.Text = lblNameClient.Text & "  " & reader.GetString(0)
             Loop
-            ' The reader is closed before DbfCommand is reused for the grid query.
-            reader.Close()
         Catch ex As Exception
             MsgBox("Невозможно прочитать наименование клиента из базы данных", MsgBoxStyle.Critical, "Соединение с базой данных")
+        Finally
+            ' The reader is closed before DbfCommand is reused for the grid query, also when reading
+            ' the name failed.
+            If Not reader Is Nothing Then reader.Close()
         End Try
         ' This is reached only with an open connection, unless the reader step failed after the
         ' connection dropped.

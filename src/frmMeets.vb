@@ -55,9 +55,11 @@ Public Class frmMeets
                 ' label keeps its caption unchanged.
                 Me.lblNameClient.Text = Me.lblNameClient.Text & "  " & reader.GetString(0)
             End While
-            reader.Close()
         Catch ex As Exception
             MsgBox("Невозможно прочитать наименование клиента из базы данных", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Соединение с базой данных")
+        Finally
+            ' Closed also when reading the name failed, before the same command fills the grid.
+            If Not reader Is Nothing Then reader.Close()
         End Try
         If DbfConnection.State = ConnectionState.Open Then
             Try

@@ -54,10 +54,11 @@ Public Class frmObjects
                 ' rows match, each name is appended.
                 Me.lblNameClient.Text = Me.lblNameClient.Text & "  " & Reader.GetString(0)
             End While
-            ' Closed before the same command runs the sites query.
-            Me.Reader.Close()
         Catch OdbcException As Exception
             MsgBox("Невозможно прочитать наименование клиента из базы данных", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Соединение с базой данных")
+        Finally
+            ' Closed before the same command runs the sites query, also when reading the name failed.
+            If Not Me.Reader Is Nothing Then Me.Reader.Close()
         End Try
 
         ' The sites are still loaded if reading the name failed, as long as the connection is

@@ -57,11 +57,13 @@ Public Class frmPersons
                 ' leaves only the caption.
                 lblNameClient.Text = lblNameClient.Text & "  " & reader.GetString(0)
             Loop
-            ' The reader must be closed before DbfCommand runs again for the grid fill below.
-            reader.Close()
         Catch exNameRead As Exception
             MsgBox("Невозможно прочитать наименование клиента из базы данных", _
             MsgBoxStyle.OKOnly + vbCritical, "Соединение с базой данных")
+        Finally
+            ' The reader must be closed before DbfCommand runs again for the grid fill below, also
+            ' when reading the name failed.
+            If Not reader Is Nothing Then reader.Close()
         End Try
         ' проверяем состояние соединения с базой данных
         If DbfConnection.State = ConnectionState.Open Then

@@ -67,12 +67,13 @@ Public Class frmXs
                 lblNameClient.Text &= "  " & reader.GetString(0)
             End While
 
-            ' The reader is closed before the adapter below reuses the same command.
-            reader.Close()
-
         Catch ex As Exception
             MsgBox("Невозможно прочитать наименование клиента из базы данных", MsgBoxStyle.Critical, _
                    "Соединение с базой данных")
+        Finally
+            ' The reader is closed before the adapter below reuses the same command, also when
+            ' reading the name failed.
+            If Not reader Is Nothing Then reader.Close()
         End Try
 
 

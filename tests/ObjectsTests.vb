@@ -12,6 +12,11 @@ Public Class ObjectsTests
                 Dim again = Ui.OpenFor(Of frmObjects)(clients, "btnObjects", 2)
                 Assert.Equal("  Наименование клиента:   ВЕКТОР", Ui.Label(again, "lblNameClient").Text)
                 Assert.Equal({"москва, ленина 1", "тверь, мира 2"}, Ui.Column(again, "dgrObjects", 1))
+
+                ' With a client name that cannot be read, the list is still shown.
+                Ui.Sql("UPDATE Clients SET NameClient = NULL WHERE IdClient = 2")
+                ui.Answer("Невозможно прочитать наименование клиента")
+                Assert.Equal({"москва, ленина 1", "тверь, мира 2"}, Ui.Column(Ui.OpenFor(Of frmObjects)(clients, "btnObjects", 2), "dgrObjects", 1))
             End Sub)
     End Sub
 

@@ -12,6 +12,11 @@ Public Class XsTests
                 Dim again = Ui.OpenFor(Of frmXs)(clients, "btnX", 2)
                 Assert.Equal("  Наименование клиента:   ВЕКТОР", Ui.Label(again, "lblNameClient").Text)
                 Assert.Equal({"ТЕНЬ", "ПОЛУТЕНЬ"}, Ui.Column(again, "dgrXs", 1))
+
+                ' With a client name that cannot be read, the list is still shown.
+                Ui.Sql("UPDATE Clients SET NameClient = NULL WHERE IdClient = 2")
+                ui.Answer("Невозможно прочитать наименование клиента")
+                Assert.Equal({"ТЕНЬ", "ПОЛУТЕНЬ"}, Ui.Column(Ui.OpenFor(Of frmXs)(clients, "btnX", 2), "dgrXs", 1))
             End Sub)
     End Sub
 
