@@ -31,6 +31,8 @@ Public Class frmCalls
 
 
     Private Sub frmCalls_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Given before the open, so that edit and delete have it even when this load cannot open it.
+        DbfCommand.Connection = DbfConnection
         If DbfConnection.State = ConnectionState.Closed Then
             Try
                 DbfConnection.Open()
@@ -40,7 +42,6 @@ Public Class frmCalls
             End Try
         End If
         Try
-            DbfCommand.Connection = DbfConnection
             DbfCommand.CommandText = "Select NameClient from clients where IdClient = " & IdClient
             reader = DbfCommand.ExecuteReader
             Do While reader.Read
@@ -136,8 +137,9 @@ Public Class frmCalls
         intCount = CShort(DbfCommand.ExecuteScalar)
         ' CurrentRowIndex is -1 when the grid has no current row. The count checks the database,
         ' and the index checks the grid.
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
-        If intCount = 0 Or dgrCalls.CurrentRowIndex < 0 Or dsCalls.Tables("Calls").Rows.Count = 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted
+        ' too; with OrElse, as a grid that Load never filled (CurrentRowIndex -1) has no table.
+        If intCount = 0 Or dgrCalls.CurrentRowIndex < 0 OrElse dsCalls.Tables("Calls").Rows.Count = 0 Then
             MsgBox("Нет звонков клиенту для редактирования", MsgBoxStyle.Information, "Редактирование информации о звонках клиенту")
             Return
         End If
@@ -161,8 +163,9 @@ Public Class frmCalls
         End If
         DbfCommand.CommandText = "Select count(*) from Calls where IdClient =" & IdClient.ToString
         intCount = CShort(DbfCommand.ExecuteScalar)
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
-        If intCount = 0 Or dgrCalls.CurrentRowIndex < 0 Or dsCalls.Tables("Calls").Rows.Count = 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted
+        ' too; with OrElse, as a grid that Load never filled (CurrentRowIndex -1) has no table.
+        If intCount = 0 Or dgrCalls.CurrentRowIndex < 0 OrElse dsCalls.Tables("Calls").Rows.Count = 0 Then
             MsgBox("Нет звонков для удаления", MsgBoxStyle.Information, "Удаление информации о звонке клиенту")
             Return
         End If

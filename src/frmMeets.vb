@@ -37,6 +37,8 @@ Public Class frmMeets
     ''' opened, nothing is loaded.
     ''' </summary>
     Private Sub frmCalls_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Given before the open, so that edit and delete have it even when this load cannot open it.
+        DbfCommand.Connection = DbfConnection
         'Проверка соединения
         If DbfConnection.State = ConnectionState.Closed Then
             Try
@@ -47,7 +49,6 @@ Public Class frmMeets
             End Try
         End If
         Try
-            DbfCommand.Connection = DbfConnection
             DbfCommand.CommandText = "Select NameClient from clients where IdClient = " & IdClient
             reader = DbfCommand.ExecuteReader()
             While reader.Read() = True
@@ -125,8 +126,9 @@ Public Class frmMeets
         iCount = DbfCommand.ExecuteScalar
         ' CurrentRowIndex is -1 when the grid has no current row. Either condition stops the edit
         ' before column 0 is read.
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
-        If iCount = 0 Or dgrMeets.CurrentRowIndex < 0 Or dsMeets.Tables("Meets").Rows.Count = 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted
+        ' too; with OrElse, as a grid that Load never filled (CurrentRowIndex -1) has no table.
+        If iCount = 0 Or dgrMeets.CurrentRowIndex < 0 OrElse dsMeets.Tables("Meets").Rows.Count = 0 Then
             MsgBox("Нет встреч с клиентом для редактирования", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Редактирование информации о встречах с клиентом")
         Else
             ofrmEditMeet.DbfConnection = DbfConnection
@@ -153,8 +155,9 @@ Public Class frmMeets
         iCount = DbfCommand.ExecuteScalar
         ' Same guard as in edit: no meetings in the database, or no row selected in the grid,
         ' means there is nothing to delete.
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
-        If iCount = 0 Or dgrMeets.CurrentRowIndex < 0 Or dsMeets.Tables("Meets").Rows.Count = 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted
+        ' too; with OrElse, as a grid that Load never filled (CurrentRowIndex -1) has no table.
+        If iCount = 0 Or dgrMeets.CurrentRowIndex < 0 OrElse dsMeets.Tables("Meets").Rows.Count = 0 Then
             MsgBox("Нет встреч для удаления", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "Удаление встречи с клиентом")
         Else
             If MessageBox.Show("Встреча будет удалена из базы данных." & vbCrLf & vbCrLf & "Продолжить?", "Удаление встречи с клиентом", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.Yes Then

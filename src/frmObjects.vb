@@ -34,6 +34,8 @@ Public Class frmObjects
     Private Sub frmObjects_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 
+        ' Given before the open, so that edit and delete have it even when this load cannot open it.
+        DbfCommand.Connection = DbfConnection
         If DbfConnection.State = ConnectionState.Closed Then
             Try
                 'После всех проверок открываем соединение с базой
@@ -46,7 +48,6 @@ Public Class frmObjects
 
         Try
             'Чтение наименования клиента из базы данных
-            DbfCommand.Connection = DbfConnection
             DbfCommand.CommandText = "Select NameClient from clients where IdClient = " & CStr(Me.IdClient)
             Reader = DbfCommand.ExecuteReader()
             While Reader.Read()
@@ -147,8 +148,9 @@ Public Class frmObjects
 
         ' CurrentRowIndex is below zero when the grid has no current row, for example after a
         ' search finds nothing.
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
-        If CountObjects = 0 Or Me.dgrObjects.CurrentRowIndex < 0 Or Me.dsObjects.Tables("Objects").Rows.Count = 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted
+        ' too; with OrElse, as a grid that Load never filled (CurrentRowIndex -1) has no table.
+        If CountObjects = 0 Or Me.dgrObjects.CurrentRowIndex < 0 OrElse Me.dsObjects.Tables("Objects").Rows.Count = 0 Then
             MsgBox("Нет объектов для редактирования", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, "Редактирование информации об объекте клиента")
             Exit Sub
         End If
@@ -183,8 +185,9 @@ Public Class frmObjects
         DbfCommand.CommandText = "Select count(*) from Objects where IdClient =" & Me.IdClient.ToString
         CountObjects = DbfCommand.ExecuteScalar()
 
-        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted too.
-        If CountObjects = 0 Or Me.dgrObjects.CurrentRowIndex < 0 Or Me.dsObjects.Tables("Objects").Rows.Count = 0 Then
+        ' Mono's DataGrid keeps CurrentRowIndex at 0 when its table is empty, so its rows are counted
+        ' too; with OrElse, as a grid that Load never filled (CurrentRowIndex -1) has no table.
+        If CountObjects = 0 Or Me.dgrObjects.CurrentRowIndex < 0 OrElse Me.dsObjects.Tables("Objects").Rows.Count = 0 Then
             MsgBox("Нет объектов для удаления", MsgBoxStyle.OKOnly + MsgBoxStyle.Information, "Удаление объекта клиента")
             Exit Sub
         End If

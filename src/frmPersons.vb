@@ -36,6 +36,8 @@ Public Class frmPersons
     Friend daPersons As New Odbc.OdbcDataAdapter
     Friend dsPersons As New DataSet
     Private Sub frmPersons_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Given before the open, so that edit and delete have it even when this load cannot open it.
+        DbfCommand.Connection = DbfConnection
         ' проверяем состояние соединения с базой данных
         If DbfConnection.State = ConnectionState.Closed Then
             ' Если соединение не открыто, открываем его
@@ -49,7 +51,6 @@ Public Class frmPersons
         End If
         Try
             ' получаем название клиентской компании из базы данных
-            DbfCommand.Connection = DbfConnection
             DbfCommand.CommandText = "Select NameClient from clients where IdClient = " & IdClient
             reader = DbfCommand.ExecuteReader
             Do While reader.Read

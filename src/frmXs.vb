@@ -37,6 +37,8 @@ Public Class frmXs
 
         '  Поиск серых фирм
 
+        ' Given before the open, so that edit and delete have it even when this load cannot open it.
+        DbfCommand.Connection = DbfConnection
         If DbfConnection.State = ConnectionState.Closed Then
             Try
                 DbfConnection.Open()
@@ -52,8 +54,6 @@ Public Class frmXs
         '  Чтение данных из БД
 
         Try
-
-            DbfCommand.Connection = DbfConnection
 
             '  Считывание наименования клиента
 
