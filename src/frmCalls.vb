@@ -88,6 +88,7 @@ Public Class frmCalls
         AddCallForm.DbfConnection = DbfConnection
         AddCallForm.ParentsForm = Me
         AddCallForm.ShowDialog()
+        AddCallForm.Dispose()
     End Sub
 
     ''' <summary>
@@ -148,6 +149,7 @@ Public Class frmCalls
         ' The IdCall of the current grid row is taken from column 0.
         EditCallForm.IdCall = CInt(dgrCalls.Item(dgrCalls.CurrentRowIndex, 0))
         EditCallForm.ShowDialog()
+        EditCallForm.Dispose()
     End Sub
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click

@@ -427,6 +427,7 @@ Public Class frmClients
         frmInfo.DbfConnection = OdbcConnection1
         frmInfo.ParentsForm = Me
         frmInfo.ShowDialog()
+        frmInfo.Dispose()
     End Sub
 
     Private Sub btnFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFind.Click
@@ -883,6 +884,7 @@ Public Class frmClients
             .IdClient = dgrClients.Item(dgrClients.CurrentRowIndex, 0)
             ' Modal, unlike the view forms below.
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 

@@ -83,6 +83,7 @@ Public Class frmMeets
         ofrmAddMeet.DbfConnection = DbfConnection
         ofrmAddMeet.ParentsForm = Me
         ofrmAddMeet.ShowDialog()
+        ofrmAddMeet.Dispose()
     End Sub
 
     Public Sub RefreshForm()
@@ -137,6 +138,7 @@ Public Class frmMeets
             ' depend on keeping that order.
             ofrmEditMeet.IdMeet = dgrMeets.Item(dgrMeets.CurrentRowIndex, 0)
             ofrmEditMeet.ShowDialog()
+            ofrmEditMeet.Dispose()
         End If
     End Sub
 

@@ -92,6 +92,7 @@ Public Class frmObjects
         addobject.DbfConnection = Me.DbfConnection
         addobject.ParentsForm = Me
         addobject.ShowDialog()
+        addobject.Dispose()
 
     End Sub
 
@@ -161,6 +162,7 @@ Public Class frmObjects
         EditObject.IdObject = CInt(Me.dgrObjects.Item(Me.dgrObjects.CurrentRowIndex, 0))
 
         EditObject.ShowDialog()
+        EditObject.Dispose()
 
     End Sub
 

@@ -94,6 +94,7 @@ Public Class frmPersons
         FormAddPerson.DbfConnection = DbfConnection
         FormAddPerson.ParentsForm = Me
         FormAddPerson.ShowDialog()
+        FormAddPerson.Dispose()
     End Sub
 
     Public Sub RefreshForm() ' обновление формы
@@ -157,6 +158,7 @@ Public Class frmPersons
             ' Reordering that query changes which values edit and delete use.
             FormEditPerson.IdPerson = dgrPersons.Item(dgrPersons.CurrentRowIndex, 0)
             FormEditPerson.ShowDialog()
+            FormEditPerson.Dispose()
         End If
     End Sub
 

@@ -105,6 +105,7 @@ Public Class frmXs
         MyAddForm.DbfConnection = Me.DbfConnection
         MyAddForm.ParentsForm = Me
         MyAddForm.ShowDialog()
+        MyAddForm.Dispose()
     End Sub
 
     Public Sub RefreshForm()
@@ -185,6 +186,7 @@ Public Class frmXs
         ' select changes which value is passed here and used in the DELETE.
         MyEditForm.IdXs = dgrXs.Item(dgrXs.CurrentRowIndex, 0)
         MyEditForm.ShowDialog()
+        MyEditForm.Dispose()
     End Sub
 
 
