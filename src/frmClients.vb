@@ -377,7 +377,7 @@ Public Class frmClients
         Application.Exit()
     End Sub
 
-    Private Sub frmCLient_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmClients_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Tables resolve to .dbf files in the db folder under the program directory, so "Clients"
         ' means db\Clients.dbf.
         OdbcConnection1.ConnectionString = "MaxBufferSize=2048;DSN=dBASE Files;PageTimeout=5;DefaultDir=" & Application.StartupPath.ToString & "\db;DriverId=533"
@@ -480,7 +480,7 @@ Public Class frmClients
     ''' Closes the shared connection and ends the application, so view forms opened with Show close
     ''' as well.
     ''' </summary>
-    Private Sub frmCLient_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmClients_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If OdbcConnection1.State = ConnectionState.Open Then
             Try
                 OdbcConnection1.Close()
@@ -489,7 +489,7 @@ Public Class frmClients
             End Try
         End If
         ' Mono's Application.Exit raises Closing on this form again, so it is handled once.
-        RemoveHandler MyBase.Closing, AddressOf frmCLient_Closing
+        RemoveHandler MyBase.Closing, AddressOf frmClients_Closing
         Application.Exit()
     End Sub
 

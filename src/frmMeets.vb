@@ -36,7 +36,7 @@ Public Class frmMeets
     ''' IdClient and DbfConnection must be set before the form is shown. If the connection cannot be
     ''' opened, nothing is loaded.
     ''' </summary>
-    Private Sub frmCalls_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMeets_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Given before the open, so that edit and delete have it even when this load cannot open it.
         DbfCommand.Connection = DbfConnection
         'Проверка соединения

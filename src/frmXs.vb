@@ -33,7 +33,7 @@ Public Class frmXs
         Me.Close()
     End Sub
 
-    Private Sub frmCalls_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmXs_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         '  Поиск серых фирм
 
