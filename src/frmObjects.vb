@@ -40,7 +40,7 @@ Public Class frmObjects
             Try
                 'После всех проверок открываем соединение с базой
                 DbfConnection.Open()
-            Catch OdbcException As Exception
+            Catch ex As Exception
                 MsgBox("Соединение с базой данных не может быть установлено", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Соединение с базой данных")
                 Exit Sub
             End Try
@@ -55,7 +55,7 @@ Public Class frmObjects
                 ' rows match, each name is appended.
                 Me.lblNameClient.Text = Me.lblNameClient.Text & "  " & Reader.GetString(0)
             End While
-        Catch OdbcException As Exception
+        Catch ex As Exception
             MsgBox("Невозможно прочитать наименование клиента из базы данных", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Соединение с базой данных")
         Finally
             ' Closed before the same command runs the sites query, also when reading the name failed.
@@ -77,7 +77,7 @@ Public Class frmObjects
                 Me.dgrObjects.DataMember = "Objects"
                 ' Mono's read-only DataGrid fails on being entered while empty if its list allows new rows.
                 DirectCast(CType(BindingContext(Me.dsObjects, "Objects"), CurrencyManager).List, DataView).AllowNew = False
-            Catch OdbcException As Exception
+            Catch ex As Exception
                 MsgBox("Невозможно прочитать информацию из базы данных", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Чтение информации из базы данных")
             End Try
 
@@ -107,7 +107,7 @@ Public Class frmObjects
             Try
                 'После всех проверок открываем соединение с базой
                 DbfConnection.Open()
-            Catch OdbcException As Exception
+            Catch ex As Exception
                 MsgBox("Соединение с базой данных не может быть установлено", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Соединение с базой данных")
                 Exit Sub
             End Try
@@ -138,7 +138,7 @@ Public Class frmObjects
             Try
                 'После всех проверок открываем соединение с базой
                 DbfConnection.Open()
-            Catch OdbcException As Exception
+            Catch ex As Exception
                 MsgBox("Соединение с базой данных не может быть установлено", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Соединение с базой данных")
                 Exit Sub
             End Try
@@ -178,7 +178,7 @@ Public Class frmObjects
             Try
                 'После всех проверок открываем соединение с базой
                 DbfConnection.Open()
-            Catch OdbcException As Exception
+            Catch ex As Exception
                 MsgBox("Соединение с базой данных не может быть установлено", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Соединение с базой данных")
                 Exit Sub
             End Try
@@ -202,7 +202,7 @@ Public Class frmObjects
                 DbfCommand.CommandText = "DELETE FROM OBJECTS WHERE IdObject = " & Me.dgrObjects.Item(Me.dgrObjects.CurrentRowIndex, 0)
                 Try
                     DbfCommand.ExecuteNonQuery()
-                Catch OdbcException As Exception
+                Catch ex As Exception
                     MsgBox("Объект клиента не может быть удален.", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Удаление объекта клиента из базы данных")
                     Exit Sub
                 End Try
@@ -226,7 +226,7 @@ Public Class frmObjects
             Try
                 'После всех проверок открываем соединение с базой
                 DbfConnection.Open()
-            Catch OdbcException As Exception
+            Catch ex As Exception
                 MsgBox("Соединение с базой данных не может быть установлено", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Соединение с базой данных")
                 Exit Sub
             End Try

@@ -174,12 +174,12 @@ Public Class frmPersons
                 Exit Sub
             End Try
         End If
-        Dim i As Short
+        Dim cnt As Short
         DbfCommand.CommandText = "Select count(*) from Persons where IdClient =" & _
             IdClient.ToString
-        i = DbfCommand.ExecuteScalar()
+        cnt = DbfCommand.ExecuteScalar()
         ' Проверяем количество контактных лиц клиента
-        If i = 0 Then
+        If cnt = 0 Then
             ' Если контактных лиц нет, выводим сообщение об ошибке
             MsgBox("Нет контактных лиц для удаления", _
             MsgBoxStyle.OKOnly + vbInformation, "Удаление информации о контактном лице клиента")
