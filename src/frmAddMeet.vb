@@ -65,7 +65,7 @@ Partial Public Class frmAddMeet
                 Try
                     DbfConnection.Open()
                 Catch ex As Exception
-                    MsgBox("Соединение с базой данных не может быть установлено.", 16, "Соединение с базой данных")
+                    MsgBox("Соединение с базой данных не может быть установлено.", MsgBoxStyle.Critical, "Соединение с базой данных")
                     Return
                 End Try
             End If
@@ -76,7 +76,7 @@ Partial Public Class frmAddMeet
             Try
                 IdMeet = CInt(DbfCommand.ExecuteScalar())
             Catch ex As Exception
-                MsgBox("Количество встреч с клиентом не может быть прочитано.", 16, "Чтение из базы данных")
+                MsgBox("Количество встреч с клиентом не может быть прочитано.", MsgBoxStyle.Critical, "Чтение из базы данных")
                 Return
             End Try
 
@@ -87,7 +87,7 @@ Partial Public Class frmAddMeet
                 Try
                     IdMeet = CInt(DbfCommand.ExecuteScalar())
                 Catch ex As Exception
-                    MsgBox("Максимальный номер встречи с клиентами не может быть прочитан.", 16, "Чтение из базы данных")
+                    MsgBox("Максимальный номер встречи с клиентами не может быть прочитан.", MsgBoxStyle.Critical, "Чтение из базы данных")
                     Return
                 End Try
                 ' The next number is the highest existing one plus one, for example 7 becomes 8.
@@ -100,11 +100,11 @@ Partial Public Class frmAddMeet
             Try
                 DbfCommand.ExecuteNonQuery()
             Catch ex As Exception
-                MsgBox("Встреча с клиентом не может быть добавлена. Возможно Вы ошиблись в формета даты", 16, "Добавление встречи с клиентом в базу данных")
+                MsgBox("Встреча с клиентом не может быть добавлена. Возможно Вы ошиблись в формета даты", MsgBoxStyle.Critical, "Добавление встречи с клиентом в базу данных")
                 Return
             End Try
 
-            MsgBox("Встреча с клиентом добавлена успешно", 64, "Добавление встречи с клиентом в базу данных")
+            MsgBox("Встреча с клиентом добавлена успешно", MsgBoxStyle.Information, "Добавление встречи с клиентом в базу данных")
 
             txtDateMeet.Clear()
             txtPerson.Clear()

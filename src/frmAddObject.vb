@@ -34,7 +34,7 @@ Partial Public Class frmAddObject
                 Try
                     DbfConnection.Open()
                 Catch ex As Exception
-                    MsgBox("Соединение с базой данных не может быть установлено.", 16, "Соединение с базой данных")
+                    MsgBox("Соединение с базой данных не может быть установлено.", MsgBoxStyle.Critical, "Соединение с базой данных")
                     Exit Sub
                 End Try
             End If
@@ -43,7 +43,7 @@ Partial Public Class frmAddObject
             Try
                 IdObject = DbfCommand.ExecuteScalar
             Catch ex As Exception
-                MsgBox("Количество объектов клиента не может быть прочитано.", 16, "Чтение из базы данных")
+                MsgBox("Количество объектов клиента не может быть прочитано.", MsgBoxStyle.Critical, "Чтение из базы данных")
                 Exit Sub
             End Try
 
@@ -56,7 +56,7 @@ Partial Public Class frmAddObject
                 Try
                     IdObject = DbfCommand.ExecuteScalar
                 Catch ex As Exception
-                    MsgBox("Максимальный номер объекта клиента не может быть прочитан.", 16, "Чтение из базы данных")
+                    MsgBox("Максимальный номер объекта клиента не может быть прочитан.", MsgBoxStyle.Critical, "Чтение из базы данных")
                     Exit Sub
                 End Try
                 IdObject = IdObject + 1
@@ -73,7 +73,7 @@ Partial Public Class frmAddObject
             Try
                 DbfCommand.ExecuteNonQuery()
             Catch ex As Exception
-                MsgBox(ex.ToString + "Объект клиента не может быть добавлен.", 16, "Добавление объекта клиента в базу данных")
+                MsgBox(ex.ToString + "Объект клиента не может быть добавлен.", MsgBoxStyle.Critical, "Добавление объекта клиента в базу данных")
                 Exit Sub
             Finally
                 ' The command is a field reused on every click, so parameters are cleared even
@@ -81,7 +81,7 @@ Partial Public Class frmAddObject
                 DbfCommand.Parameters.Clear()
             End Try
 
-            MsgBox("Объект клиента добавлено успешно", 64, "Добавление объекта клиента в базу данных")
+            MsgBox("Объект клиента добавлено успешно", MsgBoxStyle.Information, "Добавление объекта клиента в базу данных")
             'Очищаем поля формы
             txtAddress.Clear()
             txtAddInfo.Clear()

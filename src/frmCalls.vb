@@ -173,8 +173,8 @@ Public Class frmCalls
         End If
         ' The delete runs only when both prompts are answered Yes.
         Dim Answ1 As DialogResult, Answ2 As DialogResult
-        Answ1 = MessageBox.Show("Звонок будет удален из базы данных." & Chr(13) & Chr(10) & _
-                                     Chr(13) & Chr(10) & "Продолжить?", "Удаление звонка клиенту", _
+        Answ1 = MessageBox.Show("Звонок будет удален из базы данных." & vbCrLf & _
+                                     vbCrLf & "Продолжить?", "Удаление звонка клиенту", _
                                      MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
         If Answ1 = DialogResult.Yes Then
             Answ2 = MessageBox.Show("Вы уверены что хотите удалить данный звонок?", _

@@ -115,7 +115,7 @@ Public Class frmEditX
             End While
             reader.Close()
         Catch ex As Exception
-            MsgBox(ex.ToString + "Невозможно прочитать данные из базы данных", 16, "Чтение из базы данных")
+            MsgBox(ex.ToString + "Невозможно прочитать данные из базы данных", MsgBoxStyle.Critical, "Чтение из базы данных")
             If reader IsNot Nothing Then
                 reader.Close()
             End If
