@@ -96,7 +96,7 @@ Partial Public Class frmAddMeet
 
             ' No column list is given, so the values must follow the table's column order.
             ' Doubling quotes keeps text like it's intact as it''s.
-            DbfCommand.CommandText = "INSERT INTO Meets VALUES (" & "'" & CStr(IdMeet) & "', '" & CStr(ParentsForm.IdClient) & "', '" & Replace(txtDateMeet.Text.ToString, "'", "''") & "', '" & Replace(txtPerson.Text.ToString, "'", "''") & "', '" & Replace(txtConcurents.Text.ToString, "'", "''") & "', '" & Replace(txtSkidki.Text.ToString, "'", "''") & "', '" & Replace(txtResult.Text.ToString, "'", "''") & "', '" & Replace(txtAddInfo.Text.ToString, "'", "''") & "')"
+            DbfCommand.CommandText = "INSERT INTO Meets VALUES ('" & IdMeet & "', '" & ParentsForm.IdClient & "', '" & Replace(txtDateMeet.Text.ToString, "'", "''") & "', '" & Replace(txtPerson.Text.ToString, "'", "''") & "', '" & Replace(txtConcurents.Text.ToString, "'", "''") & "', '" & Replace(txtSkidki.Text.ToString, "'", "''") & "', '" & Replace(txtResult.Text.ToString, "'", "''") & "', '" & Replace(txtAddInfo.Text.ToString, "'", "''") & "')"
             Try
                 DbfCommand.ExecuteNonQuery()
             Catch ex As Exception

@@ -76,7 +76,7 @@ Public Class frmClients
             Try
                 ' Each table is one .dbf file in the db folder, so its presence is checked as a
                 ' file before DROP TABLE.
-                DbfName = DirName & "" & "\Clients.dbf"
+                DbfName = DirName & "\Clients.dbf"
                 If IO.File.Exists(DbfName) Then
                     MyDBF.CommandText = "DROP TABLE Clients"
                     MyDBF.ExecuteNonQuery()
@@ -119,7 +119,7 @@ Public Class frmClients
             ' Удаление таблиц базы данных серых фирм
             '
             Try
-                DbfName = DirName & "" & "\Xs.dbf"
+                DbfName = DirName & "\Xs.dbf"
                 If IO.File.Exists(DbfName) Then
                     MyDBF.CommandText = "DROP TABLE Xs"
                     MyDBF.ExecuteNonQuery()
@@ -163,7 +163,7 @@ Public Class frmClients
             ' Удаление таблиц базы данных объектов
             '
             Try
-                DbfName = DirName & "" & "\Objects.dbf"
+                DbfName = DirName & "\Objects.dbf"
                 If IO.File.Exists(DbfName) Then
                     MyDBF.CommandText = "DROP TABLE Objects"
                     MyDBF.ExecuteNonQuery()
@@ -198,7 +198,7 @@ Public Class frmClients
             ' Удаление таблиц базы лиц, принимающих решения
             '
             Try
-                DbfName = DirName & "" & "\Persons.dbf"
+                DbfName = DirName & "\Persons.dbf"
                 If IO.File.Exists(DbfName) Then
                     MyDBF.CommandText = "DROP TABLE Persons"
                     MyDBF.ExecuteNonQuery()
@@ -233,7 +233,7 @@ Public Class frmClients
             ' Удаление таблиц базы данных встреч
             '
             Try
-                DbfName = DirName & "" & "\Meets.dbf"
+                DbfName = DirName & "\Meets.dbf"
                 If IO.File.Exists(DbfName) Then
                     MyDBF.CommandText = "DROP TABLE Meets"
                     MyDBF.ExecuteNonQuery()
@@ -275,7 +275,7 @@ Public Class frmClients
             ' Удаление таблиц базы звонков
             '
             Try
-                DbfName = DirName & "" & "\Calls.dbf"
+                DbfName = DirName & "\Calls.dbf"
                 If IO.File.Exists(DbfName) Then
                     MyDBF.CommandText = "DROP TABLE Calls"
                     MyDBF.ExecuteNonQuery()

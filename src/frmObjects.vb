@@ -48,7 +48,7 @@ Public Class frmObjects
 
         Try
             'Чтение наименования клиента из базы данных
-            DbfCommand.CommandText = "Select NameClient from clients where IdClient = " & CStr(Me.IdClient)
+            DbfCommand.CommandText = "Select NameClient from clients where IdClient = " & Me.IdClient
             Reader = DbfCommand.ExecuteReader()
             While Reader.Read()
                 ' Appends to the designer text, so the name appears after the caption. If several
