@@ -22,20 +22,20 @@ Partial Public Class frmEditCall
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         ' Every empty required field is marked, not only the first; AddInfo is optional.
-        Dim NoEmty As Boolean = True
+        Dim NoEmpty As Boolean = True
         If txtDateCall.Text.ToString = "" Then
             lblDateCall.ForeColor = Color.Red
-            NoEmty = False
+            NoEmpty = False
         End If
         If txtPerson.Text.ToString = "" Then
             lblPerson.ForeColor = Color.Red
-            NoEmty = False
+            NoEmpty = False
         End If
         If txtResult.Text.ToString = "" Then
             lblResult.ForeColor = Color.Red
-            NoEmty = False
+            NoEmpty = False
         End If
-        If NoEmty Then
+        If NoEmpty Then
             DbfCommand.Connection = DbfConnection
             If DbfConnection.State = ConnectionState.Closed Then
                 Try
